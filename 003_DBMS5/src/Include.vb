@@ -1,0 +1,6 @@
+Module Include
+    Public Sub GetBuildType()
+
+    End Sub
+
+End Module

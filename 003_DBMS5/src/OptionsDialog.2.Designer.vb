@@ -1,0 +1,54 @@
+Partial Class OptionsDialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnDGNFontLibrary As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnCadFontPath As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents GroupPanel7 As DevComponents.DotNetBar.Controls.GroupPanel
+    Friend WithEvents rdoVMModelSpace As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents rdoVMPaperSpace As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents rdoVMLastSaved As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents txtDGNView As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents chkUseLineTypes As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chkDisplayFills As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chkDisplayAllAttributes As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chkDisplayXrefs As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents btnXrefPath As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents rdoNoPCP As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents rdoFLPCP As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents rdoACADPCP As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents txtPCPFile As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents chkEnableStamping As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents GroupPanel8 As DevComponents.DotNetBar.Controls.GroupPanel
+    Friend WithEvents cboStampPosition As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents pnlMask As System.Windows.Forms.Panel
+    Friend WithEvents btnStampFont As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents txtStampFont As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents ButtonX3 As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnSV_Date As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnSV_Time As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnSV_Path As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnSV_FileName As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnSV_FLuser As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnSV_WinUser As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents txtStamp As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents rdoOpaque As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents rdoTransparent As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chkPrintBW As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chkForceVector As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents txtPenWidth As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents btnPCPFile As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnFLPCPSettings As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents btnRedFileFolder As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents txtRedFileFolder As DevComponents.DotNetBar.Controls.TextBoxX
+End Class

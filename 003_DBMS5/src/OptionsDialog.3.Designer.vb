@@ -1,0 +1,49 @@
+Partial Class OptionsDialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkUseRedFileFolder As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chkUseRedOptionsFolder As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents btnRedOptionsFolder As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents txtRedOptionsFolder As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents chkApplyGlobalDefaults As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chkUseDefaultRedSymbol As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents btnDefaultRedSymbol As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents txtDefaultRedSymbol As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents chkRestoreLinkZmState As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chkUseDefaultLinkSymbol As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents btnDefaultLinkSymbol As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents txtDefaultLinkSymbol As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents chkUseLinkFileFolder As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents btnLinkFileFolder As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents txtLinkFileFolder As DevComponents.DotNetBar.Controls.TextBoxX
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents chkShowViewMarks As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents grpRightClickAction As DevComponents.DotNetBar.Controls.GroupPanel
+    Friend WithEvents chkRightClickNone As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents cboRightClick As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents btnConfigureRightClick As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents chkRightClickMenu As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chkRightClickCmd As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents chkStandyEnabled As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chkAutoRunEnabled As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents rdoShade As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents rdoHide As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents rdoWireframe As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents rdoShadeWOutline As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents lstFontPath As System.Windows.Forms.ListBox
+    Friend WithEvents btnRemoveFontPath As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents lstXrefPath As System.Windows.Forms.ListBox
+    Friend WithEvents btnRemoveXrefPath As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents pnlOpt As DevComponents.DotNetBar.ItemPanel
+    Friend WithEvents btnOpt4 As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnOpt1 As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnOpt2 As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnOpt5 As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnOpt6 As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnOpt3 As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents btnOpt7 As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents chkVerifyPaths_old As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents chkVerifyPaths As DevComponents.DotNetBar.Controls.CheckBoxX
+End Class
