@@ -49,6 +49,15 @@ Public Class PictureClass
         COULD_NOT_CREATE_DBFOLDER = 10
     End Enum
 
+    ''' <summary>
+    ''' The 0/1/2 returned by the host's FLCanHandleThisFile: not supported, supported, CAD (Professional only).
+    ''' </summary>
+    Public Enum FL_FILE_TYPE
+        FLNONE = 0
+        FLRASTER = 1
+        FLCAD = 2
+    End Enum
+
     Public Structure ERROR_OBJ
         Public Number As ERR_NUMBER
         Public Desc As String

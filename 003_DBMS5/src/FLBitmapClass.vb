@@ -423,7 +423,7 @@ Public Class FLBitmapClass
             m.CurFolder = Folder
             m.BitmapDBExists = File.Exists(m.BitmapDBPath & m.BitmapDBName & ".dbf")
             If m.BitmapDBExists Then
-                If mCBObj.OpenPictureDatabase(m.BitmapDBPath, m.BitmapDBName, PictureDBLibrary.PictureClass.Access.Shared) Then
+                If mCBObj.OpenPictureDatabase(m.BitmapDBPath, m.BitmapDBName, PictureDBLibrary.PictureClass.Access.OPEN4DENY_NONE) Then
                     If Not mCBObj.FolderHasBeenCataloged(Folder, CIFolders) Then
                         DBIsHere = True
                     End If
@@ -1063,7 +1063,7 @@ Public Class FLBitmapClass
             a = m.ListStartIndex
 
             If m.BitmapDBPath <> "" Then
-                m.BitMapDBIsOpen = mCBObj.OpenPictureDatabase(m.BitmapDBPath, m.BitmapDBName, PictureDBLibrary.PictureClass.Access.Shared)
+                m.BitMapDBIsOpen = mCBObj.OpenPictureDatabase(m.BitmapDBPath, m.BitmapDBName, PictureDBLibrary.PictureClass.Access.OPEN4DENY_NONE)
             Else
                 m.BitMapDBIsOpen = False
             End If
@@ -1233,7 +1233,7 @@ Public Class FLBitmapClass
                 If BitmapRec.Bitmap IsNot Nothing Then
                     BitmapRec.Cataloged = True
                 End If
-                If mCBObj.GetLastError.Number = PictureClass.ERR_NUMBER.FileDateDoesNotMatchBitmapRecord Then
+                If mCBObj.GetLastError.Number = PictureClass.ERR_NUMBER.BITMAP_OUT_OF_DATE Then
                     BitmapRec.OutOfDate = True
                 End If
 
