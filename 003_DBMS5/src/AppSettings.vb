@@ -235,7 +235,7 @@ Public Class AppSettings
                         mThisObj = mFLTools.GetControl(11)
                     End If
                 End If
-                iRet = mFLTools.FLUserSetProfilePath(mThisObj, Value)
+                mFLTools.FLUserSetProfilePath(mThisObj, Value)
             Catch ex As Exception
                 HandleError(True, ex, "", "AppSettings.FileName")
             End Try
@@ -270,7 +270,7 @@ Public Class AppSettings
                 ' This becomes the current section for ReadString, ReadInt, WriteString and
                 ' WriteInt.
                 mFieldSection = Value
-                iRet = mFLTools.FLUserSetSectionName(mThisObj, mFieldSection)
+                mFLTools.FLUserSetSectionName(mThisObj, mFieldSection)
             Catch ex As Exception
                 HandleError(True, ex, "", "AppSettings.Section")
             End Try

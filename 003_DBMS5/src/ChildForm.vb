@@ -29,7 +29,7 @@ Public Class ChildForm
                     ' The lookup is retried on every resize, activate and close while it still
                     ' returns 0, so a window that gets its channel late still picks it up.
                     If mMyFLChannel = 0 Then
-                        mMyFLChannel = FL_Wind_Collection.ChannelForThisWindow(Me)
+                        mMyFLChannel = FL_Wind_Collection.ChannelForThisForm(Me)
                     End If
                     DebugOutput("mMyFLChannel = " & CStr(mMyFLChannel))
                     If mMyFLChannel <> 0 Then
@@ -69,7 +69,7 @@ Public Class ChildForm
             If Not Me.Tag Is "OverLook" Then
 
                 If mMyFLChannel = 0 Then
-                    mMyFLChannel = FL_Wind_Collection.ChannelForThisWindow(Me)
+                    mMyFLChannel = FL_Wind_Collection.ChannelForThisForm(Me)
                 End If
 
                 DebugOutput("ChildForm_Activated: " & Me.Handle.ToString & " - mMyFLChannel =  " & CStr(mMyFLChannel))
@@ -134,7 +134,7 @@ Public Class ChildForm
                 Exit Sub
             End If
             If mMyFLChannel = 0 Then
-                mMyFLChannel = FL_Wind_Collection.ChannelForThisWindow(Me)
+                mMyFLChannel = FL_Wind_Collection.ChannelForThisForm(Me)
             End If
             If mMyFLChannel <> 0 Then
                 FL_Wind_Collection.CloseWindow(mMyFLChannel, False)

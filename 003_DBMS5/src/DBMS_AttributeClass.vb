@@ -1183,6 +1183,8 @@ Public Class DBMS_AttributeClass
             End If
         End If
         Try
+            ' Zero from LoadInventorProperties means nothing was loaded.
+            If LoadInventorProperties(FileName) = 0 Then Return False
             Dim dataColumn As DataColumn
             Dim tmpString As String
             Dim newString As String
@@ -1224,6 +1226,7 @@ Public Class DBMS_AttributeClass
                     ThisRow.Item(dataColumn.ColumnName) = newString
                 End If
             Next
+            Return True
         Catch ex As Exception
             HandleError(True, ex, "", "DBMS_AttributeClass.FillRowWithIDWAttributes")
         End Try
@@ -1306,6 +1309,7 @@ Public Class DBMS_AttributeClass
                 TextSB.Length = 0
                 InsertType = DBMS_Main.FLAPI.GetNextBlockInsert(mDataChannel, TextSB)
             Loop
+            Return True
         Catch ex As Exception
             HandleError(True, ex, "", "DBMS_AttributeClass.FillRowWithDWGAttributes")
         End Try

@@ -832,7 +832,8 @@ Module DBMS_Data
             'We now know what we are updating with and where it is in terms of table, not grid
             CurSort = thisGrid.CurrentSort
             thisGrid.CurrentSort = ""
-            For Index = 0 To thisGrid.DataView.Count - 1
+            ' Backwards, so a row that leaves the view's filter shifts no row still to be visited.
+            For Index = thisGrid.DataView.Count - 1 To 0 Step -1
                 thisGrid.DataView(Index).BeginEdit()
                 Select Case thisFieldInfo.GenericDataType
                     Case GEN_DATA_TYPE.DT_NUMERIC
@@ -1326,6 +1327,7 @@ Module DBMS_Data
                     ThisGridClass.DataView = NewRecordView
                     frmMain.tcData.SelectedTab = thisTab
                     GridFound = True
+                    Exit For
                 End If
             Next
             If Not GridFound Then
@@ -1525,7 +1527,7 @@ Module DBMS_Data
                 If WhereIndex > 0 Then
                     TName = SQLString.Substring(index, WhereIndex - index - 1)
                 Else
-                    TName = SQLString.Substring(index, SQLString.Length - index - 1)
+                    TName = SQLString.Substring(index, SQLString.Length - index)
                 End If
                 TName = Trim(TName)
                 If TName.StartsWith("[") Then TName = TName.Substring(1)
@@ -1872,12 +1874,12 @@ Module DBMS_Data
                     If IO.File.Exists(DwgName) Then
                         If LCase(DwgName) <> LCase(gVars.CurrentFile) Then
                             DebugOutput("SingleRecordObj_PositionChanged, Viewing file")
-                            ViewFile(DwgName, VT.vtFullImage, NEW_WINDOW.NW_Decide, "")
+                            ViewFile(DwgName, VT.DBMS, NEW_WINDOW.NW_Decide, "")
                         End If
                     Else
                         MsgboxA("""" & DwgName & """ does not exist!" & vbCrLf & "Please check your data for accuracy.")
                         ' A missing file is reported and the viewer is cleared with an empty name.
-                        ViewFile("", VT.vtFullImage, NEW_WINDOW.NW_Decide, "")
+                        ViewFile("", VT.DBMS, NEW_WINDOW.NW_Decide, "")
                     End If
                 End If
             End If
@@ -2091,8 +2093,8 @@ Module DBMS_Data
                     CType(CurTable.ExtendedProperties("TableInfo"), DATA_TABLE_INFO)
                 If Not thisTableInfo.DataAdapter Is Nothing Then
                     ' GetChanges returns a copy of the pending rows, or Nothing when there are
-                    ' none. Updating the copy writes to the database but leaves the row states in
-                    ' CurTable untouched, so CurTable must be accepted or refilled afterwards.
+                    ' none. CurTable itself is updated, so RowUpdated writes new AutoNumber keys
+                    ' into its rows; it is then accepted or refilled.
                     Dim ChangedTable As DataTable = CurTable.GetChanges
                     ' The added rows are captured before the update, because afterwards nothing in
                     ' CurTable shows whether any rows were new.
@@ -2100,7 +2102,7 @@ Module DBMS_Data
                     ' The New Records tab views rows in the Added state. Once the changes are
                     ' accepted or refilled, that view would be empty, so the tab is closed first.
                     CloseNewRecordDataTab()
-                    If Not ChangedTable Is Nothing Then thisTableInfo.DataAdapter.Update(ChangedTable)
+                    If Not ChangedTable Is Nothing Then thisTableInfo.DataAdapter.Update(CurTable)
                     ' For these tables with new rows, CurTable is cleared and refilled from the
                     ' adapter so it holds the rows as the database now stores them. Otherwise the
                     ' pending states are simply accepted.

@@ -580,7 +580,7 @@ Public Class DBMS_DataPanelClass
 
                                         If Me.mEditDataObjList(i).FieldInfo.IsNullable Then
                                             Me.CurrentEditRow(Me.mEditDataObjList(i).FieldInfo.Name) = DBNull.Value
-                                        ElseIf Me.mEditDataObjList(i).FieldInfo.GenericDataType = DBMS_DataClass.GEN_DATA_TYPE.DT_NUMBER Then
+                                        ElseIf Me.mEditDataObjList(i).FieldInfo.GenericDataType = DBMS_DataClass.GEN_DATA_TYPE.DT_NUMERIC Then
 
                                             Me.CurrentEditRow(Me.mEditDataObjList(i).FieldInfo.Name) = 0
 
@@ -1141,8 +1141,8 @@ Public Class DBMS_DataPanelClass
             Try
                 If Me.mLabelList.Length > 0 Then
                     For i As Integer = 0 To Me.mLabelList.Length - 1
-                        RemoveHandler Me.mLabelList(UBound(Me.mLabelList)).DoubleClick, AddressOf Me.FieldLabel_DoubleClick
-                        RemoveHandler Me.mLabelList(UBound(Me.mLabelList)).MouseUp, AddressOf Me.FieldLabel_MouseUp
+                        RemoveHandler Me.mLabelList(i).DoubleClick, AddressOf Me.FieldLabel_DoubleClick
+                        RemoveHandler Me.mLabelList(i).MouseUp, AddressOf Me.FieldLabel_MouseUp
                         Me.mpnlDisplay.Controls.Remove(Me.mLabelList(i))
                         Me.mLabelList(i).Dispose()
                     Next
@@ -1150,8 +1150,8 @@ Public Class DBMS_DataPanelClass
                 End If
                 If Me.mTextBoxList.Length > 0 Then
                     For i As Integer = 0 To Me.mTextBoxList.Length - 1
-                        If Not Me.mTextBoxList(UBound(Me.mTextBoxList)).DataBindings.Item("Text") Is Nothing Then
-                            Me.mTextBoxList(UBound(Me.mTextBoxList)).DataBindings.Remove(Me.mTextBoxList(UBound(Me.mTextBoxList)).DataBindings.Item("Text"))
+                        If Not Me.mTextBoxList(i).DataBindings.Item("Text") Is Nothing Then
+                            Me.mTextBoxList(i).DataBindings.Remove(Me.mTextBoxList(i).DataBindings.Item("Text"))
                         End If
                         Me.mpnlDisplay.Controls.Remove(Me.mTextBoxList(i))
                         Me.mTextBoxList(i).Dispose()

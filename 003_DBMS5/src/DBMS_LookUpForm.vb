@@ -1,4 +1,4 @@
-Imports DBMS_DataClass
+Imports DBMS5.DBMS_DataClass
 Public Class DBMS_LookUpForm
     ''' <summary>
     ''' While True, the change handlers for the checkboxes and default text return early, so values
@@ -395,7 +395,7 @@ Public Class DBMS_LookUpForm
     End Sub
 
     ''' <summary>
-    ''' Boolean accepts only "true" or "false" in any case. Text must fit MaxLength, so with a
+    ''' Boolean accepts only "true" or "false" in any case. Text must fit a MaxLength above 0, so with a
     ''' MaxLength of 10 a 10-character value passes and 11 fails. Types not listed here always fail.
     ''' Every failure shows a message.
     ''' </summary>
@@ -415,7 +415,7 @@ Public Class DBMS_LookUpForm
                     Return True
                 End If
             Case GEN_DATA_TYPE.DT_TEXT
-                If DataText.Length <= FldInfo.MaxLength Then
+                If FldInfo.MaxLength <= 0 OrElse DataText.Length <= FldInfo.MaxLength Then
                     Return True
                 Else
                     HandleError(True, Nothing, "Data for '" & FldInfo.DisplayName & "' field is longer than the field definition!", "DBMS_DataPanelClass.DataIsOK")

@@ -316,9 +316,9 @@ Module DBMS_Main
             DebugOutput("gVars.InStandbyMode = " & gVars.InStandbyMode.ToString)
 
             gVars.DontAllowSecondInstance = False
-            ' A missing AllowSecondInstance entry reads as 0, so by default only one instance
+            ' A missing DontAllowSecondInstance entry reads as 1, so by default only one instance
             ' runs.
-            If fldbUser.ReadInt("AllowSecondInstance", 0) = 0 Then
+            If FLUser.ReadInt("DontAllowSecondInstance", 1) = 1 Then
                 'default:
                 gVars.DontAllowSecondInstance = True
             End If
@@ -390,11 +390,11 @@ Module DBMS_Main
             DebugOutput("UseLastDirectory = " & gVars.UseLastDir & ", InitialWorkingDir = " & gVars.InitialWorkingDir)
 
             'creates a Delegate of memory pointer for FL_EventCallBack function
-            FLEVENT_Delegate = New FLAPILib.EventCallBackEx(AddressOf FL_EventCallBack)
+            FLEVENT_Delegate = New EventCallBackEx(AddressOf FL_EventCallBack)
             ' Both delegates are kept in module fields so they stay referenced for as long as
             ' native code holds the callback pointers. A delegate that has been collected would
             ' leave native code calling into freed memory.
-            FLCOORDS_Delegate = New FLAPILib.CoordsCallBack(AddressOf FastLookCoordsCallBack)
+            FLCOORDS_Delegate = New CoordsCallBack(AddressOf FastLookCoordsCallBack)
 
             ' From here on, incoming commands are parsed as they arrive. Whatever was queued up to
             ' this point is run by ProcessCommands further down.
@@ -1050,12 +1050,12 @@ Module DBMS_Main
 
                 CurFL_FileType = FLAPI.GetFLStatus(gChannel, 98)
                 Select Case CurFL_FileType
-                    Case DBMS_DataClass.FILE_TYPE.DWG
+                    Case FILE_TYPE.DWG
                         If AttributeObj.HasDWGMap = False Then
                             MsgboxA("The fields of this table are not yet mapped to Block Attributes!")
                             Exit Sub
                         End If
-                    Case DBMS_DataClass.FILE_TYPE.IDW
+                    Case FILE_TYPE.IDW
                         If AttributeObj.HasIDWMap = False Then
                             MsgboxA("The fields of this table are not yet mapped to File Properties!")
                             Exit Sub
@@ -1180,7 +1180,6 @@ Module DBMS_Main
                                 '12.1.29a: Added new logic for adding data that doesn't match view map (File path is not a match)
                                 'Note that this issue doesn't correct for missing updating with moved source files.
                                 'Also note that we need to prompt to add a record even if a FastLook drawing is not be open, for moved source files.
-                                AddNewRec = True
                                 ' create a new row with the drawing's path
                                 NewRow = ThisTable.NewRow()
                                 ' Set the new field with the file's path info
@@ -1936,7 +1935,7 @@ Module DBMS_Main
         If ThisTable IsNot Nothing Then
 
             Try
-                tblInfo = CType(CurTable.ExtendedProperties("TableInfo"), DBMS_DataClass.DATA_TABLE_INFO)
+                tblInfo = CType(ThisTable.ExtendedProperties("TableInfo"), DBMS_DataClass.DATA_TABLE_INFO)
                 mapInfo = tblInfo.ViewMapInfo
 
                 If mapInfo Is Nothing Then
@@ -2452,18 +2451,18 @@ Module DBMS_Main
             ' the viewer folder. A network install with NetworkCountType 0 takes them from
             ' fluser.ini there.
             If gVars.IsNetwork = False Or FLData.NetworkCountType = 1 Then
-                If IO.File.Exists(gDB.FastLookFolder & "fluser.dat") Then
+                If IO.File.Exists(gDB.FastLookFolder & "\fluser.dat") Then
                     Try
-                        GetINIEntriesFromTemplateFile(gDB.FastLookFolder & "fluser.dat")
+                        GetINIEntriesFromTemplateFile(gDB.FastLookFolder & "\fluser.dat")
                     Catch ex As Exception
                         HandleError(False, ex, "", "CheckForProperInstallation - copy ini dat")
 
                     End Try
                 End If
-                If IO.File.Exists(gDB.FastLookFolder & gDB.FastLookToolBarDatFile) And _
+                If IO.File.Exists(gDB.FastLookFolder & "\" & gDB.FastLookToolBarDatFile) And _
                             IO.File.Exists(gDB.FastLookAppSettingsFolder & gDB.FastLookToolBarDatFile) = False Then
                     Try
-                        IO.File.Copy(gDB.FastLookFolder & gDB.FastLookToolBarDatFile, gDB.FastLookAppSettingsFolder & gDB.FastLookToolBarDatFile)
+                        IO.File.Copy(gDB.FastLookFolder & "\" & gDB.FastLookToolBarDatFile, gDB.FastLookAppSettingsFolder & gDB.FastLookToolBarDatFile)
                     Catch ex As Exception
                         HandleError(False, ex, "", "CheckForProperInstallation - copy dat")
 
@@ -2475,9 +2474,9 @@ Module DBMS_Main
                     Try
                         GetINIEntriesFromTemplateFile(gDB.FastLookFolder & "\fluser.ini")
                         'if not found, may be network:
-                        If IO.File.Exists(gDB.FastLookFolder & gDB.FastLookToolBarDatFile) And _
+                        If IO.File.Exists(gDB.FastLookFolder & "\" & gDB.FastLookToolBarDatFile) And _
                                         IO.File.Exists(gDB.FastLookAppSettingsFolder & gDB.FastLookToolBarDatFile) = False Then
-                            IO.File.Copy(gDB.FastLookFolder & gDB.FastLookToolBarDatFile, gDB.FastLookAppSettingsFolder & gDB.FastLookToolBarDatFile)
+                            IO.File.Copy(gDB.FastLookFolder & "\" & gDB.FastLookToolBarDatFile, gDB.FastLookAppSettingsFolder & gDB.FastLookToolBarDatFile)
                         End If
                     Catch ex As Exception
                         HandleError(False, ex, "", "CheckForProperInstallation - copy dat")
@@ -2534,6 +2533,7 @@ Module DBMS_Main
         End If
 
         FLUser = New AppSettings(True, gVars.Version)
+        FLUser.IsFastLook = True
 
     End Sub
 
@@ -2541,6 +2541,18 @@ Module DBMS_Main
         gVars.CurrentFile = ""
 
     End Sub
+
+    ' The messages Module1.MsgWindow_MessageReceived takes by number.
+    Private Const WM_QUEUECMD As Integer = 55555
+    Private Const WM_BITMAP_CATALOG_COMPLETED As Integer = 15557
+    Private Const WM_BITMAP_CATALOG_ABORTED As Integer = 15558
+    Private Const WM_BITMAP_CATALOG_UPDATE As Integer = 15559
+    Private Const WM_BITMAP_CATALOG_CANCEL As Integer = 15560
+    Private Const WM_BITMAP_CATALOG_HANDLE As Integer = 15561
+    Private Const WM_CLOSESPLASH As Integer = 15562
+    ' No sender in the program uses these two; they only need numbers of their own.
+    Private Const WM_SHUTDOWN_AFTER_PRINT As Integer = 15565
+    Private Const WM_MUST_SHUTDOWN As Integer = 15566
 
     ''' <summary>
     ''' Handles window messages from other instances and from preview catalog workers. Depending on
@@ -2576,6 +2588,7 @@ Module DBMS_Main
                             CommandsToProcess(UBound(CommandsToProcess)).CommandString = LSBAtom.ToString
                             CommandsToProcess(UBound(CommandsToProcess)).HasBeenProcessed = False
                             DebugOutput("MsgWindow_MessageReceived: Command # " & CStr(UBound(CommandsToProcess)) & ", " & CommandsToProcess(UBound(CommandsToProcess)).CommandString)
+                            Exit Sub
                         Else
                             'immediate response - no need to queue anything:
                             ParseCommandLine(LSBAtom.ToString)
@@ -2601,7 +2614,7 @@ Module DBMS_Main
                         ' are not opened again on the next message.
                         If UBound(gListOfFiles) > 0 Then
                             For i As Integer = 1 To UBound(gListOfFiles)
-                                ViewFile(gListOfFiles(i), VT.FROM_COMMAND_LINE, NEW_WINDOW.NW_Decide, "")
+                                ViewFile(gListOfFiles(i), VT.CommandLine, NEW_WINDOW.NW_Decide, "")
                             Next
                         End If
                         ReDim gListOfFiles(0)
@@ -2613,7 +2626,7 @@ Module DBMS_Main
                     DebugOutput("Bitmap_Task_Completed, Indx: " & Indx)
                     ' Only the folder currently on screen is redrawn. For any other folder the
                     ' user just gets a notice. The task is removed in both branches.
-                    If PreviewObj.CurrentFolder = PreviewObj.Item(Indx) Then
+                    If PreviewObj.CurrentFolder = PreviewObj.CatalogTaskFolder(Indx) Then
                         'refresh list:
                         Dim ListOfFiles(0 To 0) As String
                         PreviewObj.RemoveCatalogTask(Indx)
@@ -2623,14 +2636,14 @@ Module DBMS_Main
                         DirPanel.GetAllFilesInList(ListOfFiles)
                         PreviewObj.DisplayBitmapsForThisFolder(DirPanel.CurrentPath, ListOfFiles, DirPanel.SelectedFiles)
                     Else
-                        MsgboxA("Folder: " & PreviewObj.Item(Indx) & " has been cataloged." & Chr(13) & " You may now preview this folder.")
+                        MsgboxA("Folder: " & PreviewObj.CatalogTaskFolder(Indx) & " has been cataloged." & Chr(13) & " You may now preview this folder.")
                         PreviewObj.RemoveCatalogTask(Indx)
                     End If
 
                 Case WM_BITMAP_CATALOG_ABORTED
                     Indx = CInt(wParam)
                     DebugOutput("**** Bitmap_Task_Aborted, Indx: " & Indx)
-                    If PreviewObj.CurrentFolder = PreviewObj.Item(Indx) Then
+                    If PreviewObj.CurrentFolder = PreviewObj.CatalogTaskFolder(Indx) Then
                         'refresh list:
                         Dim ListOfFiles(0 To 0) As String
                         PreviewObj.RemoveCatalogTask(Indx)
@@ -2640,7 +2653,7 @@ Module DBMS_Main
                         DirPanel.GetAllFilesInList(ListOfFiles)
                         PreviewObj.DisplayBitmapsForThisFolder(DirPanel.CurrentPath, ListOfFiles, DirPanel.SelectedFiles)
                     Else
-                        MsgboxA("Cataloging for Folder: " & PreviewObj.Item(Indx) & " has been aborted." & Chr(13) & " An error occured, so you will have to try again later.")
+                        MsgboxA("Cataloging for Folder: " & PreviewObj.CatalogTaskFolder(Indx) & " has been aborted." & Chr(13) & " An error occured, so you will have to try again later.")
                         PreviewObj.RemoveCatalogTask(Indx)
                     End If
 
@@ -2648,15 +2661,15 @@ Module DBMS_Main
                     'Use this code later to post an update of progress at the top of the preview window
                     Indx = CInt(wParam)
                     DebugOutput("Bitmap_Task_Update, Indx: " & Indx)
-                    If PreviewObj.CurrentFolder = PreviewObj.Item(Indx) Then
+                    If PreviewObj.CurrentFolder = PreviewObj.CatalogTaskFolder(Indx) Then
                         PreviewObj.CatalogTaskPercentComplete(Indx) = lParam
                         PreviewObj.TaskProgress = lParam
                     Else
-                        DebugOutput(PreviewObj.Item(Indx) & " is not current, Indx: " & Indx)
+                        DebugOutput(PreviewObj.CatalogTaskFolder(Indx) & " is not current, Indx: " & Indx)
                         ' An empty folder name at this index means the task has already been
                         ' removed here. The worker window that is still sending updates is
                         ' therefore told to cancel, using the handle it reported earlier.
-                        If PreviewObj.Item(Indx) = "" Then
+                        If PreviewObj.CatalogTaskFolder(Indx) = "" Then
                             'May have to terminate task - post to object that was running:
                             Dim RetWin As Integer
                             RetWin = PreviewObj.CatalogTaskWindowHandle(Indx)

@@ -283,11 +283,11 @@ Public Class DBMS_ReportClass
 
 					ThisRec.Width = mTabs(I)
 					'Check if we've run out of room
-					If ThisRec.X >= e.MarginBounds.Width Then Exit For
+					If ThisRec.X >= e.MarginBounds.Right Then Exit For
 
 					'Check width
-					If ThisRec.X + ThisRec.Width > e.MarginBounds.Width Then
-						ThisRec.Width = e.MarginBounds.Width - ThisRec.X
+					If ThisRec.X + ThisRec.Width > e.MarginBounds.Right Then
+						ThisRec.Width = e.MarginBounds.Right - ThisRec.X
 					End If
 
 
@@ -309,11 +309,11 @@ Public Class DBMS_ReportClass
 					For J = 0 To mFields.Length - 1
 						ThisRec.Width = mTabs(J)
 						'Check if we've run out of room
-						If ThisRec.X >= e.MarginBounds.Width Then Exit For
+						If ThisRec.X >= e.MarginBounds.Right Then Exit For
 
 						'Check width
-						If ThisRec.X + ThisRec.Width > e.MarginBounds.Width Then
-							ThisRec.Width = e.MarginBounds.Width - ThisRec.X
+						If ThisRec.X + ThisRec.Width > e.MarginBounds.Right Then
+							ThisRec.Width = e.MarginBounds.Right - ThisRec.X
 						End If
 
 						ThisValue = ""
@@ -1026,6 +1026,8 @@ Exit_Proc:
 	Private Sub SetCurrentReportFromForm()
 		mReport.Fields = New Field_Info() {}
 		Dim Item As Field_Info
+		' The sort the form shows ("Sort on: " & field, see SetFormToCurrentReport) goes to the report.
+		If mReportForm.btnSort.Text.StartsWith("Sort on: ") Then mReport.SortBy = mReportForm.btnSort.Text.Substring(9)
 
 		Try
 			' Fields hold the list's own Field_Info objects rather than copies.

@@ -1872,7 +1872,7 @@ Public Class DBMS_SearchPanelClass
                                         fieldStr = "[" & ColumnName & "] >= " & retStr(0)
                                     End If
                                     If IsNumeric(retStr(1)) Then
-                                        fieldStr &= " And [" & ColumnName & "] <= " & retStr(1)
+                                        fieldStr &= If(fieldStr = "", "", " And ") & "[" & ColumnName & "] <= " & retStr(1)
                                     End If
                                 ElseIf IsNumeric(tempVal) Then
                                     'If no ; char is present then we must have
@@ -1891,7 +1891,7 @@ Public Class DBMS_SearchPanelClass
                                         fieldStr = "[" & ColumnName & "] >= #" & retStr(0) & "#"
                                     End If
                                     If IsDate(retStr(1)) Then
-                                        fieldStr &= " And [" & ColumnName & "] <= #" & retStr(1) & "#"
+                                        fieldStr &= If(fieldStr = "", "", " And ") & "[" & ColumnName & "] <= #" & retStr(1) & "#"
                                     End If
                                 ElseIf IsDate(tempVal) Then
                                     'If no ; char is present then we must have
@@ -1900,7 +1900,7 @@ Public Class DBMS_SearchPanelClass
                                 End If
 
                             Case GEN_DATA_TYPE.DT_BOOLEAN
-                                If LCase(tempVal) = "false" Or Val(tempVal) = 0 Then
+                                If LCase(tempVal) = "false" Or (Val(tempVal) = 0 And LCase(tempVal) <> "true") Then
                                     fieldStr = "[" & ColumnName & "] = False"
                                 ElseIf LCase(tempVal) = "true" Or Val(tempVal) = 1 Or Val(tempVal) = -1 Then
                                     fieldStr = "[" & ColumnName & "] = True"

@@ -2007,9 +2007,9 @@ Public Class DataGridClass
                 ' the one left recorded.
                 gDB.DrawingViewedFromTable = mDrawings(RowNo).DrawingFile
                 If mDrawings.Length = 1 Then
-                    ViewFile(mDrawings(RowNo).DrawingFile, VT.VT_FromTable, NEW_WINDOW.NW_Decide, mDrawings(RowNo).LayoutName)
+                    ViewFile(mDrawings(RowNo).DrawingFile, VT.DBMS, NEW_WINDOW.NW_Decide, mDrawings(RowNo).LayoutName)
                 Else
-                    ViewFile(mDrawings(RowNo).DrawingFile, VT.VT_FromTable, NEW_WINDOW.NW_Force, mDrawings(RowNo).LayoutName)
+                    ViewFile(mDrawings(RowNo).DrawingFile, VT.DBMS, NEW_WINDOW.NW_Force, mDrawings(RowNo).LayoutName)
                 End If
             Else
                 MsgboxA("""" & mDrawings(RowNo).DrawingFile & """ does not exist!" _

@@ -660,9 +660,9 @@ Public Class Directory_Panel
 
             ' A single file opens with NW_Decide, while several are passed together as one array.
             If GetSelectedFiles(FileList) = 1 Then
-                ViewFile(FileList(1), VT.VFT_AUTO_DETECT, NEW_WINDOW.NW_Decide, "")
+                ViewFile(FileList(1), VT.FileList, NEW_WINDOW.NW_Decide, "")
             Else
-                ViewFile(FileList, VT.VFT_AUTO_DETECT)
+                ViewFile(FileList, VT.FileList)
             End If
 
         Catch ex As Exception
@@ -1091,10 +1091,10 @@ Public Class Directory_Panel
                     Next x
 
                     'Launch the viewer for a multifile view
-                    ViewFile(FLs, VT.VFT_AUTO_DETECT)
+                    ViewFile(FLs, VT.FileList)
                 Else
                     'Launch the viewer with a single selected file
-                    ViewFile(Curdir & FileList(1), VT.VFT_AUTO_DETECT, NEW_WINDOW.NW_Decide, "")
+                    ViewFile(Curdir & FileList(1), VT.FileList, NEW_WINDOW.NW_Decide, "")
                 End If
             Else
                 ThumbNailObj.CurrentFile = Curdir & FileList(1)

@@ -91,7 +91,7 @@ Public Class ExportForm
         ' Drops the last four characters of the source name and appends Ext, so it assumes a dot
         ' plus three-letter extension: "plan.dwg" with ".bmp" gives "plan.bmp". txtFrom must be
         ' set before a selection is made.
-        txtTo.Text = Left$(txtFrom.Text, Len(txtFrom.Text) - 4) & LBItem.Ext
+        txtTo.Text = Strings.Left(txtFrom.Text, Len(txtFrom.Text) - 4) & LBItem.Ext
 
         If mIsVector = True And LBItem.IsRaster = True Then
             grpSettings.Enabled = True

@@ -456,7 +456,7 @@ Public Class FastLookWindowCollection
         Dim CurTool As Integer
         Dim ThisMenuItem As FLContextMenuItem
         Try
-            If ThisActionObj.Action = RightClickAction.ACTION_TYPE.AutoDetect Then
+            If ThisActionObj.Action = RightClickAction.ACTION_TYPE.None Then
                 ' A channel of 0 means the action is applied to every open window in the list.
                 If thisChannelOnly <> 0 Then
                     FLAPI.MouseClickAction(thisChannelOnly, MOUSE_EVENT_TYPE.MOUSE_RIGHT_CLICK, COMMAND.FL_AUTO_DETECT, 1, 0, "")
@@ -715,7 +715,7 @@ Public Class FastLookWindowCollection
         Dim AnyBarDeleted As Boolean
         Try
             thisPanel = New Panel
-            If Not gVars.UseMDITabs Then
+            If Not Me.mUseMDITabs Then
                 AddHandler thisPanel.Resize, AddressOf Panel_Resize
                 ParentChildForm = New ChildForm()
                 DebugOutput("OpenWindow Form Created: " & ParentChildForm.Handle.ToString)
@@ -724,10 +724,10 @@ Public Class FastLookWindowCollection
                 thisPanel.Dock = DockStyle.Fill
                 ParentChildForm.MdiParent = Me.mParentObj
                 If IsCompare Then
-                    ' Fits the compare form to the left of Splitter1. With Splitter1.Left at 900
-                    ' and pnlMainInfo.Left at 200, RightSide is 700, so the form is 680 wide at
-                    ' (10,10) and 300 high.
-                    Dim RightSide As Integer = frmMain.Splitter1.Left - frmMain.pnlMainInfo.Left
+                    ' Fits the compare form to the docked panel left of Splitter1. With
+                    ' Splitter1.Left at 216 and pnlDockedNavContainer.Left at 0, RightSide is 216,
+                    ' so the form is 196 wide at (10,10) and 300 high.
+                    Dim RightSide As Integer = frmMain.Splitter1.Left - frmMain.pnlDockedNavContainer.Left
                     With ParentChildForm
                         .WindowState = FormWindowState.Normal
                         .Left = 10

@@ -1,6 +1,14 @@
 Option Explicit On
 Public Class FontSelectionForm
 
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+    End Sub
+
     Private mStylesEnabled As Boolean = True
     ''' <summary>
     ''' Keeps the size and style handlers from rebuilding the preview while Load fills the lists.

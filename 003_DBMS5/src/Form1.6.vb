@@ -231,9 +231,9 @@ Partial Public Class Form1
                 .Items.Add(btn)
                 btn = New DevComponents.DotNetBar.ButtonItem
                 btn.Category = "Function"
-                btn.GlobalName = "ID_Configuration"
+                btn.GlobalName = "ID_Config"
                 btn.ImageIndex = 11
-                btn.Name = "ID_Configuration"
+                btn.Name = "ID_Config"
                 btn.Text = "Configuration"
                 btn.Tooltip = "Configuration"
                 .Items.Add(btn)
@@ -984,9 +984,8 @@ Partial Public Class Form1
         Catch ex As Exception
             ' Any exception ends the whole build. Items added before the failure stay registered,
             ' and every item after it is never created. The error goes to HandleError with this
-            ' method's name, and the omitted arguments are left to HandleError's optional
-            ' parameters.
-            HandleError(, ex, , "CreateToolbarTools")
+            ' method's name and the message is shown; the error string is left to its default.
+            HandleError(True, ex, , "CreateToolbarTools")
         End Try
     End Sub
 

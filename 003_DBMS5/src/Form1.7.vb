@@ -514,7 +514,7 @@ Partial Public Class Form1
                         If UBound(gListOfFiles) > 0 Then
                             'open files that might have been copied to the c:\fastlook\openfiles.nme file
                             For tFile As Integer = 1 To UBound(gListOfFiles)
-                                ViewFile(gListOfFiles(tFile), VT.VT_TextualMetadata, NEW_WINDOW.NW_Decide, "")
+                                ViewFile(gListOfFiles(tFile), VT.CommandLine, NEW_WINDOW.NW_Decide, "")
 
                             Next
 

@@ -685,3 +685,15 @@ Public Interface FastLookAPI_Interface
     Function FLSetDebugLoggingMode(ByVal BitSwitch As Integer) As Integer
 
 End Interface
+
+Public Module Globals
+
+    ''' <summary>
+    ''' Values of FLData.NetworkCountType. With frmNetCount the network count is kept through the
+    ''' admin program that SetPermissions starts.
+    ''' </summary>
+    Public Enum CountControlType
+        frmNetCount = 0
+    End Enum
+
+End Module

@@ -569,7 +569,7 @@ Public Class GroupsClass
                 sr.Close()
                 fs.Close()
                 Dim Index As Integer = Description.IndexOf(vbCrLf)
-                If Index Then
+                If Index > -1 Then
                     ' Substring from the CRLF keeps the line break and every path line, so only
                     ' the name line changes. "Old" & vbCrLf & "C:\a.dwg" & vbCrLf with NewName
                     ' "New" becomes "New" & vbCrLf & "C:\a.dwg" & vbCrLf.

@@ -213,7 +213,7 @@ Public Class MessageWindowClass
 
         x = GetClassName(lhWnd, Buffer, 255)
 
-        If Left$(Buffer, InStr(Buffer, Chr$(0)) - 1) = CLASS_NAME Then
+        If Strings.Left(Buffer, InStr(Buffer, Strings.Chr(0)) - 1) = CLASS_NAME Then
             If lhWnd <> mWindowHandle Then
                 mAnotherWindowExists = True
                 ' Returning 0 stops the enumeration at the first match, and -1 continues it.

@@ -846,7 +846,7 @@ Module Module1
                     DebugOutput("Bitmap_Task_Completed, Indx: " & PrevIndex)
                     ' A finished task for the folder being shown redraws the previews at once; for
                     ' any other folder the user is told it can now be previewed.
-                    If PreviewObj.CurrentFolder = PreviewObj.Item(PrevIndex) Then
+                    If PreviewObj.CurrentFolder = PreviewObj.CatalogTaskFolder(PrevIndex) Then
                         Dim CurrentFiles(0) As String
                         PreviewObj.RemoveCatalogTask(PrevIndex)
 
@@ -854,7 +854,7 @@ Module Module1
                         DirPanel.GetAllFilesInList(CurrentFiles)
                         PreviewObj.DisplayBitmapsForThisFolder(DirPanel.CurrentPath, CurrentFiles, DirPanel.SelectedFiles)
                     Else
-                        MsgboxA("Folder: " & PreviewObj.Item(PrevIndex) & " has been cataloged." & vbCrLf & " You may now preview this folder.")
+                        MsgboxA("Folder: " & PreviewObj.CatalogTaskFolder(PrevIndex) & " has been cataloged." & vbCrLf & " You may now preview this folder.")
                         PreviewObj.RemoveCatalogTask(PrevIndex)
                     End If
 
@@ -862,7 +862,7 @@ Module Module1
                     Dim PrevIndex As Integer = wParam
                     DebugOutput("**** Bitmap_Task_Aborted, Indx: " & PrevIndex)
 
-                    If PreviewObj.CurrentFolder = PreviewObj.Item(PrevIndex) Then
+                    If PreviewObj.CurrentFolder = PreviewObj.CatalogTaskFolder(PrevIndex) Then
 
                         Dim CurrentFiles(0) As String
 
@@ -873,7 +873,7 @@ Module Module1
                         PreviewObj.DisplayBitmapsForThisFolder(DirPanel.CurrentPath, CurrentFiles, DirPanel.SelectedFiles)
 
                     Else
-                        MsgboxA("Cataloging for Folder: " & PreviewObj.Item(PrevIndex) & " has been aborted." & vbCrLf & " An error occured, so you will have to try again later.")
+                        MsgboxA("Cataloging for Folder: " & PreviewObj.CatalogTaskFolder(PrevIndex) & " has been aborted." & vbCrLf & " An error occured, so you will have to try again later.")
                         PreviewObj.RemoveCatalogTask(PrevIndex)
 
                     End If
@@ -881,15 +881,15 @@ Module Module1
                 Case 15559 'Bitmap_Task_Update
                     Dim PrevIndex As Integer = wParam
                     DebugOutput("Bitmap_Task_Update, Indx: " & PrevIndex)
-                    If PreviewObj.CurrentFolder = PreviewObj.Item(PrevIndex) Then
+                    If PreviewObj.CurrentFolder = PreviewObj.CatalogTaskFolder(PrevIndex) Then
 
                         PreviewObj.CatalogTaskPercentComplete(PrevIndex) = lParam
                         PreviewObj.TaskProgress = lParam
                     Else
-                        DebugOutput(PreviewObj.Item(PrevIndex) & " is not current, Indx: " & PrevIndex)
+                        DebugOutput(PreviewObj.CatalogTaskFolder(PrevIndex) & " is not current, Indx: " & PrevIndex)
                         ' Progress for an index whose folder entry is empty gets 15560 posted back
                         ' to that task's window, if its handle is known.
-                        If PreviewObj.Item(PrevIndex) = "" Then
+                        If PreviewObj.CatalogTaskFolder(PrevIndex) = "" Then
                             Dim PrevHandle As Integer = PreviewObj.CatalogTaskWindowHandle(PrevIndex)
                             If PrevHandle Then
                                 'Bitmap_Task_Abort
@@ -1774,7 +1774,7 @@ Module Module1
                         IsDebug = True
                         DebugOutput("clear")
                     End If
-                ElseIf CmdLineCmd.Length > 5 Then
+                ElseIf CmdLineCmd.Length > 5 And (Left(CmdLineCmd, 4) = "-db[" Or Left(CmdLineCmd, 4) = "-dt[") Then
 
                     ' Values keep the lower case of CmdLineCmd. Example: -DB[Parts] has length 10,
                     ' and Substring(4, 5) gives parts. A value without the closing ] is ignored.
@@ -1790,7 +1790,7 @@ Module Module1
                         End If
                     End If
                 Else
-                    ' Stops at the first argument of five characters or fewer that matches no
+                    ' Stops at the first argument that matches no
                     ' option. i then points at it, and the file loop below starts there. If the
                     ' loop runs out, i is past the end and no files are read.
                     Exit For
@@ -3360,7 +3360,7 @@ Module Module1
                     gVars.OverLookWindowIsOpen = False
                     Dim tmpTool As New ThisTool(frmMain.DotNetBarManager1)
 
-                    Dim tool As ButtonItem = CType(tmpTool.Item("ID_OverLook"), ButtonItem)
+                    Dim tool As ToolProp = tmpTool.Item("ID_OverLook")
                     tool.Checked = False
 
                 Case 18 'FLE_DemoPrinted
@@ -4049,7 +4049,7 @@ Module Module1
 
             If SetNavPanel And gVars.UseNavPanel And gVars.UseSmartFileList AndAlso Not DirPanel Is Nothing Then
                 DirPanel.FullPath = gVars.CurrentFile
-                If NavPnlStatus.CurrentTab = "vbFiles" Then
+                If NavPnlStatus.CurrentTab = "tbFiles" Then
                     DirPanel.SetFocus()
                 End If
             End If
@@ -4438,6 +4438,15 @@ Module Module1
         CommandLine
         DragDrop
         DBMS
+        VT_Raster
+        VT_Vector
+        VT_Default
+        VT_Viewer
+        VT_Image
+        Master
+        Decide
+        DWG
+        File_Input
     End Enum
 
 End Module

@@ -26,7 +26,7 @@ Public Class MultiRedlineForm
 
         Dim tempitem As ListViewItem
 
-        Dim rc As Integer = GetFirstRedlineReference(gChannel, Nothing, refName)
+        Dim rc As Integer = FLAPI.GetFirstRedlineReference(gChannel, Nothing, refName)
 
         Do While rc > 0
 
@@ -43,7 +43,7 @@ Public Class MultiRedlineForm
 
             ' Status kind 1 mirrors the checkbox, as ItemCheck sets it; kind 2 marks the editable
             ' file.
-            If GetRedlineFileStatus(gChannel, file, 1, "") = 1 Then
+            If FLAPI.GetRedlineFileStatus(gChannel, file, 1, "") = 1 Then
                 tempitem.Checked = True
             Else
                 tempitem.Checked = False
@@ -52,12 +52,12 @@ Public Class MultiRedlineForm
             Me.ListView1.Items.Add(tempitem)
 
             isMasterFile = False
-            If GetRedlineFileStatus(gChannel, file, 2, "") = 1 Then
+            If FLAPI.GetRedlineFileStatus(gChannel, file, 2, "") = 1 Then
                 Me.txtCurrentFile.Text = file
             End If
 
             refName.Length = 0       '//  reinitialize string to zero length
-            rc = GetNextRedlineReference(gChannel, refName)
+            rc = FLAPI.GetNextRedlineReference(gChannel, refName)
         Loop
 
         InFormLoad = False
@@ -105,7 +105,7 @@ Public Class MultiRedlineForm
 
     Private Sub btnMakeCurrent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMakeCurrent.Click
         If Me.ListView1.SelectedItems.Count = 1 Then
-            SetRedlineFileStatus(gChannel, CStr(Me.ListView1.SelectedItems(0).Tag), 2, 1, "")
+            FLAPI.SetRedlineFileStatus(gChannel, CStr(Me.ListView1.SelectedItems(0).Tag), 2, 1, "")
             Me.txtCurrentFile.Text = CStr(Me.ListView1.SelectedItems(0).Tag)
             ' Checking the item fires ItemCheck, which makes the new editable file visible and
             ' redraws it.
@@ -121,10 +121,10 @@ Public Class MultiRedlineForm
             ' Go downwards because removing an item also drops it from SelectedItems, so a rising
             ' index would skip entries or run past the end.
             For i = Me.ListView1.SelectedItems.Count - 1 To 0 Step -1
-                RemoveRedlineReference(gChannel, CStr(Me.ListView1.SelectedItems(i).Tag), 0)
+                FLAPI.RemoveRedlineReference(gChannel, CStr(Me.ListView1.SelectedItems(i).Tag), 0)
                 Me.ListView1.Items.Remove(Me.ListView1.SelectedItems(i))
             Next
-            SendFLCommand(gChannel, 103, 0)
+            FLAPI.SendFLCommand(gChannel, 103, 0)
             SuppressRedraw = False
         End If
         Me.ListView1.Focus()
@@ -137,7 +137,7 @@ Public Class MultiRedlineForm
             For i = 0 To Me.ListView1.SelectedItems.Count - 1
                 Me.ListView1.SelectedItems(i).Checked = False
             Next
-            SendFLCommand(gChannel, 103, 0)
+            FLAPI.SendFLCommand(gChannel, 103, 0)
             SuppressRedraw = False
         End If
         Me.ListView1.Focus()
@@ -150,14 +150,14 @@ Public Class MultiRedlineForm
             For i = 0 To Me.ListView1.SelectedItems.Count - 1
                 Me.ListView1.SelectedItems(i).Checked = True
             Next
-            SendFLCommand(gChannel, 103, 0)
+            FLAPI.SendFLCommand(gChannel, 103, 0)
             SuppressRedraw = False
         End If
         Me.ListView1.Focus()
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        SaveRedlineReferencesToFile(gChannel)
+        FLAPI.SaveRedlineReferencesToFile(gChannel)
         Me.ListView1.Focus()
     End Sub
 
@@ -166,7 +166,7 @@ Public Class MultiRedlineForm
 
         Dim fileref As New Text.StringBuilder(256)
 
-        GetRedlinePath(gChannel, fileref)
+        FLAPI.GetRedlinePath(gChannel, fileref)
 
         dlg.Filter = "Redline Files|*.red"
         dlg.FilterIndex = 1
@@ -180,7 +180,7 @@ Public Class MultiRedlineForm
             tempitem.Text = dlg.FileName
             tempitem.Tag = dlg.FileName
             Me.ListView1.Items.Add(tempitem)
-            AddRedlineReference(gChannel, dlg.FileName, 0)
+            FLAPI.AddRedlineReference(gChannel, dlg.FileName, 0)
             ' Checked is set only after the reference is added, so the status write in ItemCheck
             ' targets a file that is already attached.
             tempitem.Checked = True
@@ -196,13 +196,13 @@ Public Class MultiRedlineForm
     Private Sub ListView1_ItemCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles ListView1.ItemCheck
         If InFormLoad = False Then
             If e.NewValue = CheckState.Checked Then
-                SetRedlineFileStatus(gChannel, CStr(Me.ListView1.Items(e.Index).Tag), 1, 1, "")
+                FLAPI.SetRedlineFileStatus(gChannel, CStr(Me.ListView1.Items(e.Index).Tag), 1, 1, "")
             Else
-                SetRedlineFileStatus(gChannel, CStr(Me.ListView1.Items(e.Index).Tag), 1, 0, "")
+                FLAPI.SetRedlineFileStatus(gChannel, CStr(Me.ListView1.Items(e.Index).Tag), 1, 0, "")
             End If
 
             If Not SuppressRedraw Then
-                SendFLCommand(gChannel, 103, 0)
+                FLAPI.SendFLCommand(gChannel, 103, 0)
             End If
             Me.ListView1.Focus()
         End If

@@ -51,7 +51,7 @@ Partial Public Class OptionsDialog
             mInFormLoad = True
 
             Dim myColorScheme As New ColorScheme
-            ReDim mOptionButtons(8)
+            ReDim mOptionButtons(9)
             mOptionButtons(1) = btnOpt1
             mOptionButtons(2) = btnOpt2
             mOptionButtons(3) = btnOpt3
@@ -60,9 +60,9 @@ Partial Public Class OptionsDialog
             mOptionButtons(6) = btnOpt6
             mOptionButtons(7) = btnOpt7
             mOptionButtons(8) = btnOpt8
-            mOptionButtons(8) = btnOpt9
+            mOptionButtons(9) = btnOpt9
 
-            ReDim mDisplayPanels(8)
+            ReDim mDisplayPanels(9)
             mDisplayPanels(1) = pnlAppearance
             mDisplayPanels(2) = pnlViewConfig
             mDisplayPanels(3) = pnlMail
@@ -71,7 +71,7 @@ Partial Public Class OptionsDialog
             mDisplayPanels(6) = pnlRedLink
             mDisplayPanels(7) = pnlPrinting
             mDisplayPanels(8) = pnlData
-            mDisplayPanels(8) = pnlDBMS
+            mDisplayPanels(9) = pnlDBMS
 
             ' Element 0 is never filled, so the loop starts at 1. Every page is moved into
             ' pnlContainer at its origin, so the pages overlay each other and the visible one
@@ -526,7 +526,7 @@ Partial Public Class OptionsDialog
             ' The PCP options are pushed to the channel whether or not the file was restored.
             FLAPI.SetFLConfig(gChannel, CHANNEL_CONFIG.SET_PCP_OPTIONS, PCPsettings.UsePCP, PCPsettings.PcpFile)
 
-            RevertToPreviousSettings()
+            DynamicSettings.RevertToPreviousSettings()
 
         Catch ex As Exception
             HandleError(True, ex, "", "btnCancel_Click")

@@ -435,9 +435,9 @@ Public Class SearchForFilesForm
                 fnamestg = ListView1.SelectedItems(0).SubItems(1).Text & "\" & Me.ListView1.SelectedItems(0).Text
                 ViewFile(fnamestg, VT.VT_Image, NEW_WINDOW.NW_Decide, "")
             ElseIf Me.ListView1.SelectedItems.Count > 1 Then
-                ' The array starts empty with UBound -1 and grows by one element for each selected
-                ' item.
-                fnames = New String() {}
+                ' Element 0 stays unused, as ViewFile reads the list from index 1; the array grows
+                ' by one element for each selected item.
+                fnames = New String() {""}
                 For i = 0 To ListView1.SelectedItems.Count - 1
                     ReDim Preserve fnames(UBound(fnames) + 1)
                     fnamestg = ListView1.SelectedItems(i).SubItems(1).Text & "\" & Me.ListView1.SelectedItems(i).Text

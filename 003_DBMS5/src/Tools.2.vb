@@ -39,44 +39,44 @@ Partial Module Tools
       ' run then still see an update in progress.
       IsUpdatingTools = True
       DebugOutput("UpdateToolStatus: FastLook calls begin")
-      W_Redline = GetFLStatus(gChannel, 16)
-      W_AutoFill = GetFLStatus(gChannel, 41)
-      W_FSolid = GetFLStatus(gChannel, 31)
-      W_FHighlight = GetFLStatus(gChannel, 32)
-      W_SolidFill = GetFLStatus(gChannel, 33)
-      W_MonoVector = GetFLStatus(gChannel, 43)
-      W_Link = GetFLStatus(gChannel, 28)
-      W_LinkKeep = GetFLStatus(gChannel, 40)
-      W_Link2 = GetFLStatus(gChannel, 44)
-      W_HotSpots = GetFLStatus(gChannel, 5)
-      W_VBQuery = GetFLStatus(gChannel, 3)
-      W_Zoom_Ext = GetFLStatus(gChannel, 49)
-      W_ZoomPrev = GetFLStatus(gChannel, 27)
-      W_ZoomWindow = GetFLStatus(gChannel, 19)
-      W_ZoomIn = GetFLStatus(gChannel, 20)
-      W_Layers = GetFLStatus(gChannel, 21)
+      W_Redline = FLAPI.GetFLStatus(gChannel, 16)
+      W_AutoFill = FLAPI.GetFLStatus(gChannel, 41)
+      W_FSolid = FLAPI.GetFLStatus(gChannel, 31)
+      W_FHighlight = FLAPI.GetFLStatus(gChannel, 32)
+      W_SolidFill = FLAPI.GetFLStatus(gChannel, 33)
+      W_MonoVector = FLAPI.GetFLStatus(gChannel, 43)
+      W_Link = FLAPI.GetFLStatus(gChannel, 28)
+      W_LinkKeep = FLAPI.GetFLStatus(gChannel, 40)
+      W_Link2 = FLAPI.GetFLStatus(gChannel, 44)
+      W_HotSpots = FLAPI.GetFLStatus(gChannel, 5)
+      W_VBQuery = FLAPI.GetFLStatus(gChannel, 3)
+      W_Zoom_Ext = FLAPI.GetFLStatus(gChannel, 49)
+      W_ZoomPrev = FLAPI.GetFLStatus(gChannel, 27)
+      W_ZoomWindow = FLAPI.GetFLStatus(gChannel, 19)
+      W_ZoomIn = FLAPI.GetFLStatus(gChannel, 20)
+      W_Layers = FLAPI.GetFLStatus(gChannel, 21)
       DebugOutput("UpdateToolStatus: FastLook calls 2")
-      W_Views = GetFLStatus(gChannel, 22)
-      W_Annotation = GetFLStatus(gChannel, 23)
-      W_ZoomOut = GetFLStatus(gChannel, 48)
-      W_FileInfo = GetFLStatus(gChannel, 52)
-      W_ImageAdjust = GetFLStatus(gChannel, 53)
-      W_FitToWidth = GetFLStatus(gChannel, 25)
-      W_LayerState = GetFLStatus(gChannel, 36)
-      W_IsBackground = GetFLStatus(gChannel, 37)
-      W_IsSubDirActive = GetFLStatus(gChannel, 38)
-      W_DisempowerTools = GetFLStatus(gChannel, 39)
-      W_GrayScale = GetFLStatus(gChannel, 57)
-      W_PaperSpace = GetFLStatus(gChannel, 89)
-      W_Reloadable = GetFLStatus(gChannel, 81)
-      W_HasMultiPages = GetFLStatus(gChannel, 88)
-      W_IsQuerable = GetFLStatus(gChannel, 99)
-      W_CurrentPageNum = GetFLStatus(gChannel, 78)
-      W_IsDeleted = GetFLStatus(gChannel, 86)
-      W_Transform = GetFLStatus(gChannel, 58)
-      W_HasAudio = GetFLStatus(gChannel, 101)
-      W_USeTracking = GetFLStatus(gChannel, 47)
-      W_WindowIsCompare = GetFLStatus(gChannel, 107)
+      W_Views = FLAPI.GetFLStatus(gChannel, 22)
+      W_Annotation = FLAPI.GetFLStatus(gChannel, 23)
+      W_ZoomOut = FLAPI.GetFLStatus(gChannel, 48)
+      W_FileInfo = FLAPI.GetFLStatus(gChannel, 52)
+      W_ImageAdjust = FLAPI.GetFLStatus(gChannel, 53)
+      W_FitToWidth = FLAPI.GetFLStatus(gChannel, 25)
+      W_LayerState = FLAPI.GetFLStatus(gChannel, 36)
+      W_IsBackground = FLAPI.GetFLStatus(gChannel, 37)
+      W_IsSubDirActive = FLAPI.GetFLStatus(gChannel, 38)
+      W_DisempowerTools = FLAPI.GetFLStatus(gChannel, 39)
+      W_GrayScale = FLAPI.GetFLStatus(gChannel, 57)
+      W_PaperSpace = FLAPI.GetFLStatus(gChannel, 89)
+      W_Reloadable = FLAPI.GetFLStatus(gChannel, 81)
+      W_HasMultiPages = FLAPI.GetFLStatus(gChannel, 88)
+      W_IsQuerable = FLAPI.GetFLStatus(gChannel, 99)
+      W_CurrentPageNum = FLAPI.GetFLStatus(gChannel, 78)
+      W_IsDeleted = FLAPI.GetFLStatus(gChannel, 86)
+      W_Transform = FLAPI.GetFLStatus(gChannel, 58)
+      W_HasAudio = FLAPI.GetFLStatus(gChannel, 101)
+      W_USeTracking = FLAPI.GetFLStatus(gChannel, 47)
+      W_WindowIsCompare = FLAPI.GetFLStatus(gChannel, 107)
 
       FName = "After setting Variables"
       ' Turns the tracking mode into three 0/1 flags, at most one of them set. Mode 3, or any
@@ -102,7 +102,7 @@ Partial Module Tools
       End Select
       FName = "before GetDwgName"
       DebugOutput("UpdateToolStatus: FastLook calls 5")
-      GetDwgName(gChannel, FLFName)
+      FLAPI.GetDwgName(gChannel, FLFName)
       ' An empty name means no file is open. ToEnable = 0 then disables every file-dependent tool.
       ' W_IsDeleted is forced to 0 so the page buttons stay off, and status 98 is only queried
       ' when a file is open.
@@ -114,7 +114,7 @@ Partial Module Tools
       Else
         ToEnable = 1
         tpStr = FLFName.ToString
-        EnableTrans = GetFLStatus(gChannel, 98)
+        EnableTrans = FLAPI.GetFLStatus(gChannel, 98)
       End If
       DebugOutput("UpdateToolStatus: FastLook calls completed")
       ' Compare windows override both edit modes and permissions.
@@ -139,197 +139,197 @@ Partial Module Tools
         '-----------------------------------------------
         'Main tools update
         '-----------------------------------------------
-        theTool.ToolByName("ID_OpenFile").Enabled = -1 * flPerm.FileOpenOK   ' File open rights?
+        theTool.Item("ID_OpenFile").Enabled = -1 * flPerm.FileOpenOK   ' File open rights?
 
         'Turn on window tile/cascade functions
         'if not using MDI child windows
         If gVars.UseMDITabs Then
           'cannot handle in child windows
-          theTool.ToolByName("mAutoTile").Enabled = False
-          theTool.ToolByName("ID_Cascade").Enabled = False
-          theTool.ToolByName("ID_Tile").Enabled = False
-          theTool.ToolByName("mArrangeIcons").Enabled = False
+          theTool.Item("mAutoTile").Enabled = False
+          theTool.Item("ID_Cascade").Enabled = False
+          theTool.Item("ID_Tile").Enabled = False
+          theTool.Item("mArrangeIcons").Enabled = False
         Else
-          theTool.ToolByName("ID_Cascade").Enabled = True
-          theTool.ToolByName("ID_Tile").Enabled = True
-          theTool.ToolByName("mAutoTile").Enabled = True
-          theTool.ToolByName("mArrangeIcons").Enabled = True
+          theTool.Item("ID_Cascade").Enabled = True
+          theTool.Item("ID_Tile").Enabled = True
+          theTool.Item("mAutoTile").Enabled = True
+          theTool.Item("mArrangeIcons").Enabled = True
         End If
 
-        theTool.ToolByName("mSaveLastDirectory").Checked = gVars.UseLastDir
-        theTool.ToolByName("mOpenFilesInNewWindow").Checked = gVars.OpenFilesInNewWindow
-        theTool.ToolByName("mCreateCatalog").Enabled = -1 * flPerm.CreateCatalogOK
-        theTool.ToolByName("mFind").Enabled = -1 * W_Redline
+        theTool.Item("mSaveLastDirectory").Checked = gVars.UseLastDir
+        theTool.Item("mOpenFilesInNewWindow").Checked = gVars.OpenFilesInNewWindow
+        theTool.Item("mCreateCatalog").Enabled = -1 * flPerm.CreateCatalogOK
+        theTool.Item("mFind").Enabled = -1 * W_Redline
 
         If flPerm.ChangeUserOK And _
               FLData.NetworkCountType = 0 And _
               gVars.IsNetwork Then
-          theTool.ToolByName("mLogin").Visible = True
+          theTool.Item("mLogin").Visible = True
         Else
-          theTool.ToolByName("mLogin").Visible = False
+          theTool.Item("mLogin").Visible = False
         End If
-        theTool.ToolByName("mChangePassword").Visible = flPerm.ChangePassword
+        theTool.Item("mChangePassword").Visible = flPerm.ChangePassword
 
-        theTool.ToolByName("mCopyBitmap").Enabled = -1 * ToEnable * flPerm.CopyClipOK
+        theTool.Item("mCopyBitmap").Enabled = -1 * ToEnable * flPerm.CopyClipOK
         ' Vector copies need W_File2, and data copy needs W_File, so the tracking mode picks which
         ' copy commands are offered.
-        theTool.ToolByName("mCopyBWVector").Enabled = -1 * ToEnable * W_File2 * flPerm.CopyClipOK
-        theTool.ToolByName("mCopyVector").Enabled = -1 * ToEnable * W_File2 * flPerm.CopyClipOK
-        theTool.ToolByName("mCopyData").Enabled = -1 * ToEnable * flPerm.CopyClipOK * W_File
-        theTool.ToolByName("mClipboardDataOptions").Enabled = -1 * ToEnable * flPerm.CopyClipOK * W_GrayScale
-        theTool.ToolByName("mDisplayFileSize").Checked = gVars.DisplayFileSize
-        theTool.ToolByName("mFileInfo").Enabled = -1 * ToEnable * W_FileInfo
-        theTool.ToolByName("mBlockAttributeList").Enabled = -1 * W_LayerState
-        theTool.ToolByName("mObjectData").Enabled = -1 * W_HasMultiPages
-        theTool.ToolByName("mOptionsDlg").Enabled = -1 * flPerm.ConfigOK
-        theTool.ToolByName("mUseTabs").Checked = gVars.UseMDITabs
-        theTool.ToolByName("ID_Print").Enabled = IsOKToPrint()
-        theTool.ToolByName("ID_OverLook").Enabled = -1 * ToEnable
-        theTool.ToolByName("ID_Launch").Enabled = -1 * flPerm.LaunchOK
-        theTool.ToolByName("ID_SendMail").Enabled = MapiObj.IsAvailable * flPerm.EmailOK
+        theTool.Item("mCopyBWVector").Enabled = -1 * ToEnable * W_File2 * flPerm.CopyClipOK
+        theTool.Item("mCopyVector").Enabled = -1 * ToEnable * W_File2 * flPerm.CopyClipOK
+        theTool.Item("mCopyData").Enabled = -1 * ToEnable * flPerm.CopyClipOK * W_File
+        theTool.Item("mClipboardDataOptions").Enabled = -1 * ToEnable * flPerm.CopyClipOK * W_GrayScale
+        theTool.Item("mDisplayFileSize").Checked = gVars.DisplayFileSize
+        theTool.Item("mFileInfo").Enabled = -1 * ToEnable * W_FileInfo
+        theTool.Item("mBlockAttributeList").Enabled = -1 * W_LayerState
+        theTool.Item("mObjectData").Enabled = -1 * W_HasMultiPages
+        theTool.Item("mOptionsDlg").Enabled = -1 * flPerm.ConfigOK
+        theTool.Item("mUseTabs").Checked = gVars.UseMDITabs
+        theTool.Item("ID_Print").Enabled = IsOKToPrint()
+        theTool.Item("ID_OverLook").Enabled = -1 * ToEnable
+        theTool.Item("ID_Launch").Enabled = -1 * flPerm.LaunchOK
+        theTool.Item("ID_SendMail").Enabled = MapiObj.IsAvailable * flPerm.EmailOK
 
         'TOOL BAR
-        theTool.ToolByName("ID_Compare").Enabled = -1 * ToEnable
-        theTool.ToolByName("ID_3DRotate").Enabled = -1 * W_IsQuerable * ToEnable
-        theTool.ToolByName("ID_Blocks").Enabled = -1 * W_ZoomIn * ToEnable
-        theTool.ToolByName("ID_ContrastDark").Enabled = -1 * DWGCount * ToEnable
+        theTool.Item("ID_Compare").Enabled = -1 * ToEnable
+        theTool.Item("ID_3DRotate").Enabled = -1 * W_IsQuerable * ToEnable
+        theTool.Item("ID_Blocks").Enabled = -1 * W_ZoomIn * ToEnable
+        theTool.Item("ID_ContrastDark").Enabled = -1 * DWGCount * ToEnable
         ' All four contrast buttons are cleared first. The Select below then checks at most one,
         ' and W_ImageAdjust values other than 2 to 5 leave none checked.
-        theTool.ToolByName("ID_ContrastDark").Checked = False
-        theTool.ToolByName("ID_ContrastDarkest").Enabled = -1 * DWGCount * ToEnable
-        theTool.ToolByName("ID_ContrastDarkest").Checked = False
-        theTool.ToolByName("ID_ContrastLight").Enabled = -1 * DWGCount * ToEnable
-        theTool.ToolByName("ID_ContrastLight").Checked = False
-        theTool.ToolByName("ID_ContrastLightest").Enabled = -1 * DWGCount * ToEnable
-        theTool.ToolByName("ID_ContrastLightest").Checked = False
+        theTool.Item("ID_ContrastDark").Checked = False
+        theTool.Item("ID_ContrastDarkest").Enabled = -1 * DWGCount * ToEnable
+        theTool.Item("ID_ContrastDarkest").Checked = False
+        theTool.Item("ID_ContrastLight").Enabled = -1 * DWGCount * ToEnable
+        theTool.Item("ID_ContrastLight").Checked = False
+        theTool.Item("ID_ContrastLightest").Enabled = -1 * DWGCount * ToEnable
+        theTool.Item("ID_ContrastLightest").Checked = False
         Select Case W_ImageAdjust
           Case 2
-            theTool.ToolByName("ID_ContrastLightest").Checked = True
+            theTool.Item("ID_ContrastLightest").Checked = True
           Case 3
-            theTool.ToolByName("ID_ContrastLight").Checked = True
+            theTool.Item("ID_ContrastLight").Checked = True
           Case 4
-            theTool.ToolByName("ID_ContrastDark").Checked = True
+            theTool.Item("ID_ContrastDark").Checked = True
           Case 5
-            theTool.ToolByName("ID_ContrastDarkest").Checked = True
+            theTool.Item("ID_ContrastDarkest").Checked = True
         End Select
-        theTool.ToolByName("ID_DefaultLayerConfig").Enabled = -1 * W_Layers * flPerm.LayerConfigOK * flPerm.LayerManipulateOK
-        theTool.ToolByName("ID_GrayScale").Enabled = -1 * W_FileInfo * ToEnable
-        theTool.ToolByName("ID_GrayScale").Checked = -1 * W_CurrentPageNum
+        theTool.Item("ID_DefaultLayerConfig").Enabled = -1 * W_Layers * flPerm.LayerConfigOK * flPerm.LayerManipulateOK
+        theTool.Item("ID_GrayScale").Enabled = -1 * W_FileInfo * ToEnable
+        theTool.Item("ID_GrayScale").Checked = -1 * W_CurrentPageNum
         ' Status 78 is read again here, and its result replaces the Checked value set just above.
         ' Only 1 checks the button.
-        PictureWF = GetFLStatus(gChannel, 78)
+        PictureWF = FLAPI.GetFLStatus(gChannel, 78)
         If PictureWF = 1 Then
-          theTool.ToolByName("ID_GrayScale").Checked = True
+          theTool.Item("ID_GrayScale").Checked = True
         Else
-          theTool.ToolByName("ID_GrayScale").Checked = False
+          theTool.Item("ID_GrayScale").Checked = False
         End If
-        theTool.ToolByName("ID_InitialView").Checked = -1 * GetFLStatus(gChannel, 7)
-        theTool.ToolByName("ID_InvertRaster").Enabled = -1 * ToEnable * DWGCount
-        theTool.ToolByName("ID_Layers").Enabled = -1 * W_Layers * flPerm.LayerManipulateOK
-        theTool.ToolByName("ID_MonoVector").Enabled = -1 * W_File2 * ToEnable
-        theTool.ToolByName("ID_MonoVector").Checked = -1 * W_ZoomOut
+        theTool.Item("ID_InitialView").Checked = -1 * FLAPI.GetFLStatus(gChannel, 7)
+        theTool.Item("ID_InvertRaster").Enabled = -1 * ToEnable * DWGCount
+        theTool.Item("ID_Layers").Enabled = -1 * W_Layers * flPerm.LayerManipulateOK
+        theTool.Item("ID_MonoVector").Enabled = -1 * W_File2 * ToEnable
+        theTool.Item("ID_MonoVector").Checked = -1 * W_ZoomOut
         ' Page buttons start disabled and are re-enabled only for a file with more than one page.
-        theTool.ToolByName("ID_FirstPage").Enabled = False
-        theTool.ToolByName("ID_GoToPage").Enabled = False
-        theTool.ToolByName("ID_LastPage").Enabled = False
-        theTool.ToolByName("ID_NextPage").Enabled = False
-        theTool.ToolByName("ID_PreviousPage").Enabled = False
+        theTool.Item("ID_FirstPage").Enabled = False
+        theTool.Item("ID_GoToPage").Enabled = False
+        theTool.Item("ID_LastPage").Enabled = False
+        theTool.Item("ID_NextPage").Enabled = False
+        theTool.Item("ID_PreviousPage").Enabled = False
         ' W_IsDeleted is used as the page count and W_Transform as the current page. With 5 pages
         ' on page 1: GoTo, Next and Last are enabled. On page 5: GoTo, First and Previous are
         ' enabled. On page 3: all five are enabled.
         If W_IsDeleted > 1 Then
           'multi-page loaded file
-          theTool.ToolByName("ID_GoToPage").Enabled = True
+          theTool.Item("ID_GoToPage").Enabled = True
           If W_Transform > 1 Then
             'and it's not the first page
-            theTool.ToolByName("ID_FirstPage").Enabled = True
-            theTool.ToolByName("ID_PreviousPage").Enabled = True
+            theTool.Item("ID_FirstPage").Enabled = True
+            theTool.Item("ID_PreviousPage").Enabled = True
           End If
           If W_Transform < W_IsDeleted Then
             'and it's not the last page
-            theTool.ToolByName("ID_LastPage").Enabled = True
-            theTool.ToolByName("ID_NextPage").Enabled = True
+            theTool.Item("ID_LastPage").Enabled = True
+            theTool.Item("ID_NextPage").Enabled = True
           End If
         End If
 
-        theTool.ToolByName("ID_Pan").Enabled = -1 * W_FileInfo * ToEnable
+        theTool.Item("ID_Pan").Enabled = -1 * W_FileInfo * ToEnable
         '-----------------------------------------------------
         'Paper Space/Layout controls
         '-----------------------------------------------------
         If EnableTrans = 28 Or EnableTrans = 29 Then
-          theTool.ToolByName("ID_PaperSpace").Text = "Sheets..."
-          theTool.ToolByName("ID_PaperSpace").Enabled = -1 * ToEnable
-          theTool.ToolByName("ID_PaperSpace").Checked = False
-          PictureWF = GetFLStatus(gChannel, 93)
+          theTool.Item("ID_PaperSpace").Text = "Sheets..."
+          theTool.Item("ID_PaperSpace").Enabled = -1 * ToEnable
+          theTool.Item("ID_PaperSpace").Checked = False
+          PictureWF = FLAPI.GetFLStatus(gChannel, 93)
           If PictureWF < 2 Then
-            theTool.ToolByName("ID_PaperSpace").Enabled = False
+            theTool.Item("ID_PaperSpace").Enabled = False
           End If
         Else
-          PictureWF = GetFLStatus(gChannel, 93)
+          PictureWF = FLAPI.GetFLStatus(gChannel, 93)
           If PictureWF > 2 Then
-            theTool.ToolByName("ID_PaperSpace").Text = "Layouts..."
-            theTool.ToolByName("ID_PaperSpace").Enabled = -1 * ToEnable
-            theTool.ToolByName("ID_PaperSpace").Checked = False
+            theTool.Item("ID_PaperSpace").Text = "Layouts..."
+            theTool.Item("ID_PaperSpace").Enabled = -1 * ToEnable
+            theTool.Item("ID_PaperSpace").Checked = False
           Else
-            theTool.ToolByName("ID_PaperSpace").Text = "Paper Space"
-            theTool.ToolByName("ID_PaperSpace").Enabled = -1 * ToEnable * W_Reloadable
-            PictureWF = GetFLStatus(gChannel, 80)
+            theTool.Item("ID_PaperSpace").Text = "Paper Space"
+            theTool.Item("ID_PaperSpace").Enabled = -1 * ToEnable * W_Reloadable
+            PictureWF = FLAPI.GetFLStatus(gChannel, 80)
             If PictureWF = 1 Then
-              theTool.ToolByName("ID_PaperSpace").Checked = True
+              theTool.Item("ID_PaperSpace").Checked = True
             Else
-              theTool.ToolByName("ID_PaperSpace").Checked = False
+              theTool.Item("ID_PaperSpace").Checked = False
             End If
           End If
         End If
 
-        theTool.ToolByName("ID_Redraw").Enabled = -1 * ToEnable
-        theTool.ToolByName("ID_RotateRight").Enabled = -1 * W_WindowIsCompare * ToEnable
-        theTool.ToolByName("ID_RotateLeft").Enabled = -1 * W_WindowIsCompare * ToEnable
-        theTool.ToolByName("ID_Rotate0").Enabled = -1 * W_WindowIsCompare * ToEnable
-        theTool.ToolByName("ID_Rotate180").Enabled = -1 * W_WindowIsCompare * ToEnable
-        theTool.ToolByName("ID_Rotate270").Enabled = -1 * W_WindowIsCompare * ToEnable
-        theTool.ToolByName("ID_Rotate90").Enabled = -1 * W_WindowIsCompare * ToEnable
-        theTool.ToolByName("ID_StoredViews").Enabled = -1 * W_Views
-        theTool.ToolByName("ID_ViewPoint").Enabled = -1 * W_Annotation
-        theTool.ToolByName("ID_ZoomExtents").Enabled = -1 * W_Zoom_Ext * ToEnable
-        theTool.ToolByName("ID_ZoomIn").Enabled = -1 * W_Zoom_Ext * ToEnable
-        theTool.ToolByName("ID_ZoomLimits").Enabled = -1 * W_ZoomWindow
-        theTool.ToolByName("ID_ZoomOut").Enabled = -1 * W_Zoom_Ext * ToEnable
-        theTool.ToolByName("ID_ZoomPrevious").Enabled = -1 * W_ZoomPrev
-        theTool.ToolByName("ID_AssocFiles").Enabled = -1 * ToEnable * W_FitToWidth
-        theTool.ToolByName("ID_CalcCombDist").Enabled = -1 * ToEnable * W_FileInfo
-        theTool.ToolByName("ID_CalcDist").Enabled = -1 * ToEnable * W_FileInfo
-        theTool.ToolByName("ID_CalcPolyArea").Enabled = -1 * ToEnable * W_FileInfo
-        theTool.ToolByName("ID_CalibrateMeasure").Enabled = -1 * ToEnable * W_FileInfo
-        theTool.ToolByName("ID_BlockAttr").Enabled = -1 * ToEnable * W_LayerState
-        theTool.ToolByName("ID_GetDBLinks").Enabled = -1 * ToEnable * W_IsSubDirActive
-        theTool.ToolByName("ID_GetExtData").Enabled = -1 * ToEnable * W_DisempowerTools
-        theTool.ToolByName("ID_IdentifyEntity").Enabled = -1 * ToEnable * W_DisempowerTools
+        theTool.Item("ID_Redraw").Enabled = -1 * ToEnable
+        theTool.Item("ID_RotateRight").Enabled = -1 * W_WindowIsCompare * ToEnable
+        theTool.Item("ID_RotateLeft").Enabled = -1 * W_WindowIsCompare * ToEnable
+        theTool.Item("ID_Rotate0").Enabled = -1 * W_WindowIsCompare * ToEnable
+        theTool.Item("ID_Rotate180").Enabled = -1 * W_WindowIsCompare * ToEnable
+        theTool.Item("ID_Rotate270").Enabled = -1 * W_WindowIsCompare * ToEnable
+        theTool.Item("ID_Rotate90").Enabled = -1 * W_WindowIsCompare * ToEnable
+        theTool.Item("ID_StoredViews").Enabled = -1 * W_Views
+        theTool.Item("ID_ViewPoint").Enabled = -1 * W_Annotation
+        theTool.Item("ID_ZoomExtents").Enabled = -1 * W_Zoom_Ext * ToEnable
+        theTool.Item("ID_ZoomIn").Enabled = -1 * W_Zoom_Ext * ToEnable
+        theTool.Item("ID_ZoomLimits").Enabled = -1 * W_ZoomWindow
+        theTool.Item("ID_ZoomOut").Enabled = -1 * W_Zoom_Ext * ToEnable
+        theTool.Item("ID_ZoomPrevious").Enabled = -1 * W_ZoomPrev
+        theTool.Item("ID_AssocFiles").Enabled = -1 * ToEnable * W_FitToWidth
+        theTool.Item("ID_CalcCombDist").Enabled = -1 * ToEnable * W_FileInfo
+        theTool.Item("ID_CalcDist").Enabled = -1 * ToEnable * W_FileInfo
+        theTool.Item("ID_CalcPolyArea").Enabled = -1 * ToEnable * W_FileInfo
+        theTool.Item("ID_CalibrateMeasure").Enabled = -1 * ToEnable * W_FileInfo
+        theTool.Item("ID_BlockAttr").Enabled = -1 * ToEnable * W_LayerState
+        theTool.Item("ID_GetDBLinks").Enabled = -1 * ToEnable * W_IsSubDirActive
+        theTool.Item("ID_GetExtData").Enabled = -1 * ToEnable * W_DisempowerTools
+        theTool.Item("ID_IdentifyEntity").Enabled = -1 * ToEnable * W_DisempowerTools
 
-        theTool.ToolByName("ID_Config").Enabled = -1 * flPerm.ConfigOK
+        theTool.Item("ID_Config").Enabled = -1 * flPerm.ConfigOK
 
         'Get 3D Settings
-        GetFLConfig(gChannel, 51, PictureWF, FLFName)
+        FLAPI.GetFLConfig(gChannel, 51, PictureWF, FLFName)
         If FLData.IsFLProfessional = 1 Then
-          theTool.ToolByName("ID_3D_DisplayMode").Visible = True
-          theTool.ToolByName("ID_3D_WireFrame").Checked = False
-          theTool.ToolByName("ID_3D_Hide").Checked = False
-          theTool.ToolByName("ID_3D_Shade").Checked = False
-          theTool.ToolByName("ID_3D_ShadeWOutline").Checked = False
+          theTool.Item("ID_3D_DisplayMode").Visible = True
+          theTool.Item("ID_3D_WireFrame").Checked = False
+          theTool.Item("ID_3D_Hide").Checked = False
+          theTool.Item("ID_3D_Shade").Checked = False
+          theTool.Item("ID_3D_ShadeWOutline").Checked = False
           ' Only values 0, 2, 3 and 4 check a display mode. Any other value leaves all four
           ' unchecked.
           Select Case PictureWF
             Case 0
-              theTool.ToolByName("ID_3D_WireFrame").Checked = True
+              theTool.Item("ID_3D_WireFrame").Checked = True
             Case 2
-              theTool.ToolByName("ID_3D_Hide").Checked = True
+              theTool.Item("ID_3D_Hide").Checked = True
             Case 3
-              theTool.ToolByName("ID_3D_Shade").Checked = True
+              theTool.Item("ID_3D_Shade").Checked = True
             Case 4
-              theTool.ToolByName("ID_3D_ShadeWOutline").Checked = True
+              theTool.Item("ID_3D_ShadeWOutline").Checked = True
           End Select
         Else
-          theTool.ToolByName("ID_3D_DisplayMode").Visible = False
+          theTool.Item("ID_3D_DisplayMode").Visible = False
         End If
         If Not frmMain.mLayerObj Is Nothing Then
           ' This follows the same rule as the ID_Layers button above.
@@ -340,35 +340,35 @@ Partial Module Tools
 
       If (ToolGroup And TOOL_GROUP.Redline) = TOOL_GROUP.Redline _
         Or ToolGroup = TOOL_GROUP.All Then
-        theTool.ToolByName("mOptionsRedline").Enabled = gVars.RedlineEditIsOn * W_FileInfo * flPerm.RedGlobalPrefOK
-        theTool.ToolByName("mAutoFill").Enabled = RedEnabled
-        theTool.ToolByName("mAutoFill").Checked = -1 * W_AutoFill
+        theTool.Item("mOptionsRedline").Enabled = gVars.RedlineEditIsOn * W_FileInfo * flPerm.RedGlobalPrefOK
+        theTool.Item("mAutoFill").Enabled = RedEnabled
+        theTool.Item("mAutoFill").Checked = -1 * W_AutoFill
 
-        theTool.ToolByName("mSolidFill").Enabled = RedEnabled
-        theTool.ToolByName("mSolidFill").Checked = -1 * W_SolidFill
+        theTool.Item("mSolidFill").Enabled = RedEnabled
+        theTool.Item("mSolidFill").Checked = -1 * W_SolidFill
 
-        theTool.ToolByName("mDisplaySolidEntities").Enabled = RedEnabled
-        theTool.ToolByName("mDisplaySolidEntities").Checked = -1 * W_FSolid
+        theTool.Item("mDisplaySolidEntities").Enabled = RedEnabled
+        theTool.Item("mDisplaySolidEntities").Checked = -1 * W_FSolid
 
-        theTool.ToolByName("mHighlightFill").Enabled = RedEnabled
-        theTool.ToolByName("mHighlightFill").Checked = -1 * W_FHighlight
+        theTool.Item("mHighlightFill").Enabled = RedEnabled
+        theTool.Item("mHighlightFill").Checked = -1 * W_FHighlight
 
         ' RedEnabled is True (-1) or False (0), so this is nonzero only when redline editing is
         ' allowed and W_MonoVector is nonzero.
-        theTool.ToolByName("mHatchPatern").Enabled = RedEnabled * W_MonoVector
-        theTool.ToolByName("mFilePreferences").Enabled = RedEnabled
+        theTool.Item("mHatchPatern").Enabled = RedEnabled * W_MonoVector
+        theTool.Item("mFilePreferences").Enabled = RedEnabled
 
-        theTool.ToolByName("ID_AdditionalRedlineFiles").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_Arcs").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_Arc_3P").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_Arc_CP").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_Arc_SER").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_Box").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_Capture").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_Circle").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_Cloud").Enabled = RedEnabled
+        theTool.Item("ID_AdditionalRedlineFiles").Enabled = RedEnabled
+        theTool.Item("ID_R_Arcs").Enabled = RedEnabled
+        theTool.Item("ID_R_Arc_3P").Enabled = RedEnabled
+        theTool.Item("ID_R_Arc_CP").Enabled = RedEnabled
+        theTool.Item("ID_R_Arc_SER").Enabled = RedEnabled
+        theTool.Item("ID_R_Box").Enabled = RedEnabled
+        theTool.Item("ID_R_Capture").Enabled = RedEnabled
+        theTool.Item("ID_R_Circle").Enabled = RedEnabled
+        theTool.Item("ID_R_Cloud").Enabled = RedEnabled
 
-        theTool.ToolByName("ID_R_CreateDWG").Enabled = RedEnabled * W_MonoVector
+        theTool.Item("ID_R_CreateDWG").Enabled = RedEnabled * W_MonoVector
         ' With no file open, tpStr is empty and the caption ends in an empty extension. Any
         ' extension beginning with .DWG is shown as plain ".DWG", e.g. "x.dwg" gives ".DWG".
         Dim ext As String = UCase(Path.GetExtension(tpStr))
@@ -378,71 +378,71 @@ Partial Module Tools
         '------------------------------------------
         ' Correct the Text
         '------------------------------------------
-        theTool.ToolByName("ID_R_CreateDWG").Text = "Create Redline " & ext
-        theTool.ToolByName("ID_R_CreateSymbol").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_DeleteFile").Enabled = RedEnabled * W_MonoVector * flPerm.DeleteRedOK
-        theTool.ToolByName("ID_DisplayViewMarks").Enabled = gVars.RedlineViewIsOn
-        theTool.ToolByName("ID_R_EditMode").Enabled = -1 * W_FileInfo * flPerm.MakeRedOK
-        theTool.ToolByName("ID_R_EditMode").Checked = gVars.RedlineEditIsOn
-        theTool.ToolByName("ID_R_Fill").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_Hatch").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_InsertSymbol").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_Leader").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_Line").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_Note").Enabled = RedEnabled
+        theTool.Item("ID_R_CreateDWG").Text = "Create Redline " & ext
+        theTool.Item("ID_R_CreateSymbol").Enabled = RedEnabled
+        theTool.Item("ID_R_DeleteFile").Enabled = RedEnabled * W_MonoVector * flPerm.DeleteRedOK
+        theTool.Item("ID_DisplayViewMarks").Enabled = gVars.RedlineViewIsOn
+        theTool.Item("ID_R_EditMode").Enabled = -1 * W_FileInfo * flPerm.MakeRedOK
+        theTool.Item("ID_R_EditMode").Checked = gVars.RedlineEditIsOn
+        theTool.Item("ID_R_Fill").Enabled = RedEnabled
+        theTool.Item("ID_R_Hatch").Enabled = RedEnabled
+        theTool.Item("ID_R_InsertSymbol").Enabled = RedEnabled
+        theTool.Item("ID_R_Leader").Enabled = RedEnabled
+        theTool.Item("ID_R_Line").Enabled = RedEnabled
+        theTool.Item("ID_R_Note").Enabled = RedEnabled
 
-        theTool.ToolByName("ID_R_On").Enabled = -1 * W_FileInfo * flPerm.ViewRedOK
-        theTool.ToolByName("ID_R_On").Checked = gVars.RedlineViewIsOn
-        theTool.ToolByName("ID_R_Ortho").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_PlaceViewMark").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_Pline").Enabled = RedEnabled
+        theTool.Item("ID_R_On").Enabled = -1 * W_FileInfo * flPerm.ViewRedOK
+        theTool.Item("ID_R_On").Checked = gVars.RedlineViewIsOn
+        theTool.Item("ID_R_Ortho").Enabled = RedEnabled
+        theTool.Item("ID_R_PlaceViewMark").Enabled = RedEnabled
+        theTool.Item("ID_R_Pline").Enabled = RedEnabled
 
-        theTool.ToolByName("ID_R_FilePref").Enabled = RedEnabled * flPerm.RedPrefOK
-        theTool.ToolByName("ID_R_SelectEntity").Enabled = RedEnabled
+        theTool.Item("ID_R_FilePref").Enabled = RedEnabled * flPerm.RedPrefOK
+        theTool.Item("ID_R_SelectEntity").Enabled = RedEnabled
         If W_PaperSpace = 1 Then
-          theTool.ToolByName("ID_R_SelectEntity").Checked = True
+          theTool.Item("ID_R_SelectEntity").Checked = True
         Else
-          theTool.ToolByName("ID_R_SelectEntity").Checked = False
+          theTool.Item("ID_R_SelectEntity").Checked = False
         End If
-        theTool.ToolByName("ID_R_Sketch").Enabled = RedEnabled
-        theTool.ToolByName("ID_R_Sticky").Enabled = RedEnabled
+        theTool.Item("ID_R_Sketch").Enabled = RedEnabled
+        theTool.Item("ID_R_Sticky").Enabled = RedEnabled
         ' Undo Delete also depends on the live status 94, read here rather than with the other
         ' flags above.
-        theTool.ToolByName("ID_R_UndoDelete").Enabled = RedEnabled * GetFLStatus(gChannel, 94)
+        theTool.Item("ID_R_UndoDelete").Enabled = RedEnabled * FLAPI.GetFLStatus(gChannel, 94)
 
         'Store custom
         For TLoop = 0 To frmMain.RedEntity.Items.Count - 1
-          theTool.ToolByName(frmMain.RedEntity.Items(TLoop).GlobalName).Enabled = RedEnabled
+          theTool.Item(frmMain.RedEntity.Items(TLoop).GlobalName).Enabled = RedEnabled
         Next TLoop
 
       End If
       FName = "before link group"
       If (ToolGroup And TOOL_GROUP.Link) = TOOL_GROUP.Link _
         Or ToolGroup = TOOL_GROUP.All Then
-        theTool.ToolByName("ID_L_Box").Enabled = LinkEnabled
-        theTool.ToolByName("ID_L_Circle").Enabled = LinkEnabled
-        theTool.ToolByName("ID_L_Cloud").Enabled = LinkEnabled
+        theTool.Item("ID_L_Box").Enabled = LinkEnabled
+        theTool.Item("ID_L_Circle").Enabled = LinkEnabled
+        theTool.Item("ID_L_Cloud").Enabled = LinkEnabled
         ' The menu and toolbar delete commands use the same expression, so they stay in step.
-        theTool.ToolByName("ID_L_DeleteFile").Enabled = LinkEnabled * W_Link2 * flPerm.DeleteLinkOK
-        theTool.ToolByName("mL_DeleteFile").Enabled = LinkEnabled * W_Link2 * flPerm.DeleteLinkOK
+        theTool.Item("ID_L_DeleteFile").Enabled = LinkEnabled * W_Link2 * flPerm.DeleteLinkOK
+        theTool.Item("mL_DeleteFile").Enabled = LinkEnabled * W_Link2 * flPerm.DeleteLinkOK
 
-        theTool.ToolByName("ID_L_EditMode").Enabled = -1 * flPerm.MakeLinkOK
-        theTool.ToolByName("ID_L_EditMode").Checked = gVars.LinkEditIsOn
-        theTool.ToolByName("ID_L_On").Enabled = -1 * W_FileInfo * flPerm.ViewLinkOK
-        theTool.ToolByName("ID_L_On").Checked = gVars.LinkViewIsOn
-        theTool.ToolByName("ID_L_Polyline").Enabled = LinkEnabled
-        theTool.ToolByName("ID_L_Symbol").Enabled = LinkEnabled
-        theTool.ToolByName("ID_L_Previous").Enabled = gVars.LinkViewIsOn * W_Link
-        theTool.ToolByName("ID_L_FirstLink").Enabled = gVars.LinkViewIsOn * W_Link
-        theTool.ToolByName("ID_L_History").Enabled = gVars.LinkViewIsOn * W_Link
-        theTool.ToolByName("ID_L_SelectEntity").Enabled = LinkEnabled
+        theTool.Item("ID_L_EditMode").Enabled = -1 * flPerm.MakeLinkOK
+        theTool.Item("ID_L_EditMode").Checked = gVars.LinkEditIsOn
+        theTool.Item("ID_L_On").Enabled = -1 * W_FileInfo * flPerm.ViewLinkOK
+        theTool.Item("ID_L_On").Checked = gVars.LinkViewIsOn
+        theTool.Item("ID_L_Polyline").Enabled = LinkEnabled
+        theTool.Item("ID_L_Symbol").Enabled = LinkEnabled
+        theTool.Item("ID_L_Previous").Enabled = gVars.LinkViewIsOn * W_Link
+        theTool.Item("ID_L_FirstLink").Enabled = gVars.LinkViewIsOn * W_Link
+        theTool.Item("ID_L_History").Enabled = gVars.LinkViewIsOn * W_Link
+        theTool.Item("ID_L_SelectEntity").Enabled = LinkEnabled
         If W_PaperSpace = 2 Then
-          theTool.ToolByName("ID_L_SelectEntity").Checked = True
+          theTool.Item("ID_L_SelectEntity").Checked = True
         Else
-          theTool.ToolByName("ID_L_SelectEntity").Checked = False
+          theTool.Item("ID_L_SelectEntity").Checked = False
         End If
-        theTool.ToolByName("ID_L_ShowHidden").Enabled = LinkEnabled
-        theTool.ToolByName("ID_L_ShowHidden").Checked = -1 * W_LinkKeep
+        theTool.Item("ID_L_ShowHidden").Enabled = LinkEnabled
+        theTool.Item("ID_L_ShowHidden").Checked = -1 * W_LinkKeep
       End If
       FName = "after link group"
       If Not StatusBar Is Nothing Then
@@ -470,6 +470,7 @@ Partial Module Tools
     Catch ex As Exception
       HandleError(True, ex, "", "UpdateToolStatus: ThisLine = " & FName)
       DebugOutput("UpdateToolStatus: error")
+      IsUpdatingTools = False
     End Try
   End Sub
 
@@ -489,7 +490,7 @@ Partial Module Tools
     ' the nav-update flag is set before ViewFile opens the file.
     If ThumbNailObj Is Nothing Then
       gVars.DisableNavUpdateUntilViewFinished = True
-      ViewFile(NewFile, VT.File, NEW_WINDOW.NW_Decide, "")
+      ViewFile(NewFile, VT.FKeys, NEW_WINDOW.NW_Decide, "")
     Else
       ThumbNailObj.CurrentFile = NewFile
     End If
@@ -508,7 +509,7 @@ Partial Module Tools
       NewFile = DirPanel.FullPath
       If ThumbNailObj Is Nothing Then
         gVars.DisableNavUpdateUntilViewFinished = True
-        ViewFile(NewFile, VT.File, NEW_WINDOW.NW_Decide, "")
+        ViewFile(NewFile, VT.FKeys, NEW_WINDOW.NW_Decide, "")
       Else
         ThumbNailObj.CurrentFile = NewFile
       End If

@@ -851,7 +851,7 @@ Partial Module Tools
             Select Case e.GlobalName
                 ' These are the drawing tools whose click refreshes the entity toolbar, after the
                 ' command above has been sent.
-                Case "ID_R_Arcs", "ID_R_Box", "ID_R_ArcCP", "ID_R_Circle", "ID_R_Cloud", "ID_R_Leader", "ID_R_Line", "ID_R_Arc3P", "ID_R_ArcSER", "ID_R_Pline", "ID_R_Sketch", "ID_R_Sticky", "ID_R_InsertSymbol", "ID_R_Note"
+                Case "ID_R_Arcs", "ID_R_Box", "ID_R_Arc_CP", "ID_R_Circle", "ID_R_Cloud", "ID_R_Leader", "ID_R_Line", "ID_R_Arc_3P", "ID_R_Arc_SER", "ID_R_Pline", "ID_R_Sketch", "ID_R_Sticky", "ID_R_InsertSymbol", "ID_R_Note"
                     RefreshRedlineEntityToolBar()
                 Case Else
 

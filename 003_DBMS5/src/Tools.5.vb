@@ -58,7 +58,7 @@ Partial Module Tools
 
                 comboItem = bar.Items("ID_RE_Layer")
                 comboItem.Enabled = True
-                Dim cItem As ComboItem = comboItem.SelectedItem
+                Dim cItem As DevComponents.Editors.ComboItem = comboItem.SelectedItem
                 sb = New System.Text.StringBuilder(256)
                 retVal = FLAPI.GetRedEntityProperties(gChannel, entFilter, FLAPI.REDENTPROP.LAYER, sb)
                 ' A return of 1 means the value is in sb. Any other value is one of the
@@ -78,7 +78,7 @@ Partial Module Tools
                             comboItem.SelectedIndex = -1
                             ' Unknown codes clear the control and are reported as critical. The
                             ' remaining properties are still read.
-                            HandleError(ErrorIsCritical:=True, ex:=Nothing, Msg:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.LAYER) & "), retVal=" & CStr(retVal), ProcName:="RefreshRedlineEntityToolBar")
+                            HandleError(DisplayMsg:=True, exObj:=Nothing, ErrorStr:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.LAYER) & "), retVal=" & CStr(retVal), Procedure:="RefreshRedlineEntityToolBar")
                     End Select
                 Else
                     'If we're here, then it was successful in getting the current values
@@ -122,7 +122,7 @@ Partial Module Tools
                             gotDefaultValue = True
                         Case Else
                             comboItem.Visible = False
-                            HandleError(ErrorIsCritical:=True, ex:=Nothing, Msg:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.COLOR) & "), retVal=" & CStr(retVal), ProcName:="RefreshRedlineEntityToolBar")
+                            HandleError(DisplayMsg:=True, exObj:=Nothing, ErrorStr:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.COLOR) & "), retVal=" & CStr(retVal), Procedure:="RefreshRedlineEntityToolBar")
                     End Select
                 Else
                     'If we're here, then it was successful in getting the current values
@@ -170,7 +170,7 @@ Partial Module Tools
                             gotDefaultValue = True
                         Case Else
                             textItem.Visible = False
-                            HandleError(ErrorIsCritical:=True, ex:=Nothing, Msg:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.TEXTHEIGHT) & "), retVal=" & CStr(retVal), ProcName:="RefreshRedlineEntityToolBar")
+                            HandleError(DisplayMsg:=True, exObj:=Nothing, ErrorStr:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.TEXTHEIGHT) & "), retVal=" & CStr(retVal), Procedure:="RefreshRedlineEntityToolBar")
                     End Select
                 Else
                     'If we're here, then it was successful in getting the current values
@@ -208,7 +208,7 @@ Partial Module Tools
                         Case Else
                             comboItem.SelectedIndex = -1
                             comboItem.Visible = False
-                            HandleError(ErrorIsCritical:=True, ex:=Nothing, Msg:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.FONTSTYLE) & "), retVal=" & CStr(retVal), ProcName:="RefreshRedlineEntityToolBar")
+                            HandleError(DisplayMsg:=True, exObj:=Nothing, ErrorStr:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.FONTSTYLE) & "), retVal=" & CStr(retVal), Procedure:="RefreshRedlineEntityToolBar")
                     End Select
                 Else
                     'If we're here, then it was successful in getting the current values
@@ -262,7 +262,7 @@ Partial Module Tools
                         Case Else
                             comboItem.Visible = False
                             textItem.Visible = False
-                            HandleError(ErrorIsCritical:=True, ex:=Nothing, Msg:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.LINESTYLE) & "), retVal=" & CStr(retVal), ProcName:="RefreshRedlineEntityToolBar")
+                            HandleError(DisplayMsg:=True, exObj:=Nothing, ErrorStr:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.LINESTYLE) & "), retVal=" & CStr(retVal), Procedure:="RefreshRedlineEntityToolBar")
                     End Select
                 Else
                     'If we're here, then it was successful in getting the current values
@@ -330,7 +330,7 @@ Partial Module Tools
                             gotDefaultValue = True
                         Case Else
                             comboItem.Visible = False
-                            HandleError(ErrorIsCritical:=True, ex:=Nothing, Msg:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.LINEWIDTH) & "), retVal=" & CStr(retVal), ProcName:="RefreshRedlineEntityToolBar")
+                            HandleError(DisplayMsg:=True, exObj:=Nothing, ErrorStr:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.LINEWIDTH) & "), retVal=" & CStr(retVal), Procedure:="RefreshRedlineEntityToolBar")
                     End Select
                 Else
                     'If we're here, then it was successful in getting the current values
@@ -379,7 +379,7 @@ Partial Module Tools
                                 gotDefaultValue = True
                             Case Else
                                 comboItem.Enabled = False
-                                HandleError(ErrorIsCritical:=True, ex:=Nothing, Msg:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.FILLTYPE) & "), retVal=" & CStr(retVal), ProcName:="RefreshRedlineEntityToolBar")
+                                HandleError(DisplayMsg:=True, exObj:=Nothing, ErrorStr:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.FILLTYPE) & "), retVal=" & CStr(retVal), Procedure:="RefreshRedlineEntityToolBar")
                         End Select
                     Else
                         'If we're here, then it was successful in getting the current values
@@ -445,7 +445,7 @@ Partial Module Tools
                             gotDefaultValue = True
                         Case Else
                             comboItem.Visible = False
-                            HandleError(ErrorIsCritical:=True, ex:=Nothing, Msg:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.TEXT_ROTATION) & "), retVal=" & CStr(retVal), ProcName:="RefreshRedlineEntityToolBar")
+                            HandleError(DisplayMsg:=True, exObj:=Nothing, ErrorStr:="Error on GetRedEntityProperties(" & CStr(FLAPI.REDENTPROP.TEXT_ROTATION) & "), retVal=" & CStr(retVal), Procedure:="RefreshRedlineEntityToolBar")
                     End Select
                 Else
                     'If we're here, then it was successful in getting the current values
@@ -517,7 +517,7 @@ Partial Module Tools
 
                     ' This is logged as non-critical whether or not the user chose to set the
                     ' path.
-                    HandleError(ErrorIsCritical:=False, Msg:="Error: RGL file cannot be found", ProcName:="RefreshRedlineEntityToolBar")
+                    HandleError(DisplayMsg:=False, exObj:=Nothing, ErrorStr:="Error: RGL file cannot be found", Procedure:="RefreshRedlineEntityToolBar")
                 End If
 
                 ' Lets pending window messages run before the Finally block resumes layout.
@@ -586,8 +586,8 @@ Partial Module Tools
                 bItem.Items.Clear()
                 bItem.DropDownStyle = ComboBoxStyle.DropDown
 
-                Dim MyComboItem As ComboItem
-                MyComboItem = New ComboItem
+                Dim MyComboItem As DevComponents.Editors.ComboItem
+                MyComboItem = New DevComponents.Editors.ComboItem
                 MyComboItem.Text = "0.000"
                 ' The first entry is always a zero width drawn with the thinnest bitmap.
                 MyComboItem.Tag = 0.0F
@@ -603,7 +603,7 @@ Partial Module Tools
                     If Left(DataString, 1) = "0" Then
                         DataString = Right(DataString, Len(DataString) - 1)
                     End If
-                    MyComboItem = New ComboItem
+                    MyComboItem = New DevComponents.Editors.ComboItem
                     MyComboItem.Text = DataString
                     MyComboItem.Tag = LineThick
                     MyComboItem.Image = GetLineThicknessBitmap(CByte(j))
@@ -621,12 +621,14 @@ Partial Module Tools
                     Else
                         CType(bItem.ComboBoxEx, ComboBox).Text = "0.000"
                     End If
-                    MyComboItem.Tag = Val(CType(bItem.ComboBoxEx, ComboBox).Text)
+                    bItem.Tag = Val(CType(bItem.ComboBoxEx, ComboBox).Text)
                 End If
                 IsUpdatingTools = False
 
             Catch ex As Exception
                 HandleError(True, ex,, "FillLineWidthCombo")
+            Finally
+                IsUpdatingTools = False
             End Try
         End If
     End Sub

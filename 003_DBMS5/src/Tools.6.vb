@@ -23,8 +23,8 @@ Partial Module Tools
             cbox.Items.Clear()
 
             'add by layer option
-            Dim CItem As ComboItem
-            CItem = New ComboItem
+            Dim CItem As DevComponents.Editors.ComboItem
+            CItem = New DevComponents.Editors.ComboItem
             CItem.Text = "By Layer" 'msg
             ' Tag carries the colour index the list sends. -1 is By Layer and -2 is More...; 0 to
             ' 8 are the fixed colours added below.
@@ -33,55 +33,55 @@ Partial Module Tools
             SetByLayerColor(cbox, Nothing)
 
             'add the standard colors
-            CItem = New ComboItem
+            CItem = New DevComponents.Editors.ComboItem
             CItem.Text = "Black"
             CItem.Tag = 0
             CItem.Image = GetColorBitmap(0, "")
             cbox.Items.Add(CItem)
 
-            CItem = New ComboItem
+            CItem = New DevComponents.Editors.ComboItem
             CItem.Text = "Red"
             CItem.Tag = 1
             CItem.Image = GetColorBitmap(1, "")
             cbox.Items.Add(CItem)
 
-            CItem = New ComboItem
+            CItem = New DevComponents.Editors.ComboItem
             CItem.Text = "Yellow"
             CItem.Tag = 2
             CItem.Image = GetColorBitmap(2, "")
             cbox.Items.Add(CItem)
 
-            CItem = New ComboItem
+            CItem = New DevComponents.Editors.ComboItem
             CItem.Text = "Green"
             CItem.Tag = 3
             CItem.Image = GetColorBitmap(3, "")
             cbox.Items.Add(CItem)
 
-            CItem = New ComboItem
+            CItem = New DevComponents.Editors.ComboItem
             CItem.Text = "Cyan"
             CItem.Tag = 4
             CItem.Image = GetColorBitmap(4, "")
             cbox.Items.Add(CItem)
 
-            CItem = New ComboItem
+            CItem = New DevComponents.Editors.ComboItem
             CItem.Text = "Blue"
             CItem.Tag = 5
             CItem.Image = GetColorBitmap(5, "")
             cbox.Items.Add(CItem)
 
-            CItem = New ComboItem
+            CItem = New DevComponents.Editors.ComboItem
             CItem.Text = "Magenta"
             CItem.Tag = 6
             CItem.Image = GetColorBitmap(6, "")
             cbox.Items.Add(CItem)
 
-            CItem = New ComboItem
+            CItem = New DevComponents.Editors.ComboItem
             CItem.Text = "White"
             CItem.Tag = 7
             CItem.Image = GetColorBitmap(7, "")
             cbox.Items.Add(CItem)
 
-            CItem = New ComboItem
+            CItem = New DevComponents.Editors.ComboItem
             CItem.Text = "Dark Gray"
             CItem.Tag = 8
             CItem.Image = GetColorBitmap(8, "")
@@ -93,7 +93,7 @@ Partial Module Tools
             ' empty name are skipped.
             For X = 1 To UBound(RedlineSessionColors)
                 If RedlineSessionColors(X).ColorName <> "" Then
-                    CItem = New ComboItem
+                    CItem = New DevComponents.Editors.ComboItem
                     CItem.Tag = RedlineSessionColors(X).ColorNumber
                     CItem.Text = RedlineSessionColors(X).ColorName
                     CItem.Image = GetColorBitmap(RedlineSessionColors(X).ColorNumber, RedlineSessionColors(X).RGB)
@@ -111,7 +111,7 @@ Partial Module Tools
                     ' Text with no leading number gives 0, which selects Black.
                     colorID = CInt(Int(Val(NewColor.ToString)))
                     For X = 0 To cbox.Items.Count - 1
-                        CItem = CType(cbox.Items.Item(X), ComboItem)
+                        CItem = CType(cbox.Items.Item(X), DevComponents.Editors.ComboItem)
                         If CType(CItem.Tag, Integer) = colorID Then
                             cbox.SelectedIndex = X
                             Exit For
@@ -129,7 +129,7 @@ Partial Module Tools
             End If
 
             'this will place the 'more colors' option at the bottom of the list
-            CItem = New ComboItem
+            CItem = New DevComponents.Editors.ComboItem
             CItem.Text = "More..." 'msg
             CItem.Tag = -2
             cbox.Items.Add(CItem)
@@ -161,11 +161,11 @@ Partial Module Tools
             Dim RLayerCount As Integer
             RLayerCount = FLAPI.GetFirstRedLayerName(gChannel, RLayerName)
             Dim I As Integer
-            Dim CItem As ComboItem
+            Dim CItem As DevComponents.Editors.ComboItem
             ' GetFirstRedLayerName returns the count and fills the first name. Each pass stores
             ' the current name, then clears the buffer so the next name is not appended to it.
             For I = 1 To RLayerCount
-                CItem = New ComboItem
+                CItem = New DevComponents.Editors.ComboItem
                 CItem.Text = RLayerName.ToString
                 cbox.Items.Add(CItem)
                 RLayerName.Length = 0
@@ -181,7 +181,7 @@ Partial Module Tools
                     ret = FLAPI.GetRedEntityProperties(gChannel, "", 0, RLayerName)
                     If ret > 0 Then
                         For I = 0 To cbox.Items.Count - 1
-                            CItem = CType(cbox.Items.Item(I), ComboItem)
+                            CItem = CType(cbox.Items.Item(I), DevComponents.Editors.ComboItem)
                             ' Match is case-insensitive. Exit Sub on a match skips the DoEvents
                             ' call below.
                             If LCase(CItem.Text) = LCase(RLayerName.ToString) Then
@@ -218,7 +218,7 @@ Partial Module Tools
             ' line added below has Tag 0, so the next refill removes it too.
             If cbox.Items.Count > 2 Then
                 Do Until cbox.Items.Count = 0
-                    If CInt(CType(cbox.Items.Item(0), ComboItem).Tag) = 1 Then
+                    If CInt(CType(cbox.Items.Item(0), DevComponents.Editors.ComboItem).Tag) = 1 Then
                         'get out if first item is separator
                         Exit Do
                     Else
@@ -227,8 +227,8 @@ Partial Module Tools
                 Loop
             End If
             'add Dafault to the top of the list
-            Dim CItem As ComboItem
-            CItem = New ComboItem
+            Dim CItem As DevComponents.Editors.ComboItem
+            CItem = New DevComponents.Editors.ComboItem
             CItem.Text = "<default>" ' msg
             CItem.Tag = 0
             cbox.Items.Insert(0, CItem)
@@ -238,7 +238,7 @@ Partial Module Tools
             rStyleCount = FLAPI.GetFirstRedFontStyleName(gChannel, rStyleName)
             Dim I As Integer
             For I = 1 To rStyleCount
-                CItem = New ComboItem
+                CItem = New DevComponents.Editors.ComboItem
                 CItem.Text = rStyleName.ToString
                 CItem.Tag = 0
                 cbox.Items.Insert(I, CItem)
@@ -247,7 +247,7 @@ Partial Module Tools
             Next
             '
             'add -------------------
-            CItem = New ComboItem
+            CItem = New DevComponents.Editors.ComboItem
             CItem.Text = "-------------------------"
             CItem.Tag = 0
             cbox.Items.Insert(I, CItem)
@@ -260,7 +260,7 @@ Partial Module Tools
                     ret = FLAPI.GetRedEntityProperties(gChannel, "", 5, rStyleName)
                     If ret > 0 Then
                         For I = 0 To cbox.Items.Count - 1
-                            CItem = CType(cbox.Items.Item(I), ComboItem)
+                            CItem = CType(cbox.Items.Item(I), DevComponents.Editors.ComboItem)
                             If LCase(CItem.Text) = LCase(rStyleName.ToString) Then
                                 cbox.SelectedIndex = I
                                 Exit Sub
@@ -296,9 +296,9 @@ Partial Module Tools
             rLineStyleCount = FLAPI.GetFirstRedLineStyleName(gChannel, rLineStyleName)
 
             Dim I As Integer
-            Dim CItem As ComboItem
+            Dim CItem As DevComponents.Editors.ComboItem
             For I = 1 To rLineStyleCount
-                CItem = New ComboItem
+                CItem = New DevComponents.Editors.ComboItem
                 CItem.Text = rLineStyleName.ToString
                 cbox.Items.Add(CItem)
                 rLineStyleName.Length = 0
@@ -311,7 +311,7 @@ Partial Module Tools
                     ret = FLAPI.GetRedEntityProperties(gChannel, "", 6, rLineStyleName)
                     If ret > 0 Then
                         For I = 0 To cbox.Items.Count - 1
-                            CItem = CType(cbox.Items.Item(I), ComboItem)
+                            CItem = CType(cbox.Items.Item(I), DevComponents.Editors.ComboItem)
                             ' There is no Exit For, so if several names match case-insensitively
                             ' the last match stays selected.
                             If LCase(CItem.Text) = LCase(rLineStyleName.ToString) Then
@@ -355,13 +355,13 @@ Partial Module Tools
 
             Dim tValue As String
             Dim Idx As Integer
-            Dim CItem As ComboItem
+            Dim CItem As DevComponents.Editors.ComboItem
             Dim cbox As ComboBoxItem
             Select Case Tool.GlobalName
                 Case "ID_RE_LineStyle"
                     If Tool.SelectedIndex < 0 Then Exit Sub
                     If Tool.SelectedIndex = -1 Then Exit Sub
-                    tValue = CType(Tool.SelectedItem, ComboItem).Text
+                    tValue = CType(Tool.SelectedItem, DevComponents.Editors.ComboItem).Text
                     If selCount > 0 Then
                         FLAPI.SetRedEntityProperties(gChannel, "-1", 6, tValue, 2)
                     Else
@@ -370,7 +370,7 @@ Partial Module Tools
                 Case "ID_RE_FontStyle"
                     If Tool.SelectedIndex < 0 Then Exit Sub
 
-                    CItem = CType(Tool.SelectedItem, ComboItem)
+                    CItem = CType(Tool.SelectedItem, DevComponents.Editors.ComboItem)
                     tValue = CItem.Text
                     ' The dashed line is not a style; choosing it puts the selection back to the
                     ' last real choice kept in Tool.Tag (or "<default>") and sends nothing.
@@ -437,7 +437,7 @@ Partial Module Tools
                     End If
                 Case "ID_RE_Layer"
                     If Tool.SelectedIndex < 0 Then Exit Sub
-                    CItem = CType(Tool.Items.Item(Tool.SelectedIndex), ComboItem)
+                    CItem = CType(Tool.Items.Item(Tool.SelectedIndex), DevComponents.Editors.ComboItem)
                     tValue = CItem.Text
                     If tValue <> "" Then
                         If selCount > 0 Then
@@ -452,7 +452,7 @@ Partial Module Tools
                     End If
                 Case "ID_RE_Color"
                     If Tool.SelectedIndex < 0 Then Exit Sub
-                    CItem = CType(Tool.Items.Item(Tool.SelectedIndex), ComboItem)
+                    CItem = CType(Tool.Items.Item(Tool.SelectedIndex), DevComponents.Editors.ComboItem)
                     If CItem.Tag Is Nothing Then
                         Exit Sub
                     End If
@@ -479,7 +479,7 @@ Partial Module Tools
                             tValue = Str(newIndex)
                             Dim IsNewColor As Boolean = True
                             For Idx = 0 To Tool.Items.Count - 1
-                                CItem = CType(Tool.Items(Idx), ComboItem)
+                                CItem = CType(Tool.Items(Idx), DevComponents.Editors.ComboItem)
                                 If CType(CItem.Tag, Integer) = newIndex Then
                                     IsNewColor = False
                                     Exit For
@@ -497,7 +497,7 @@ Partial Module Tools
                             ' for the colour read before it opened, and nothing is sent. If no
                             ' entry has that index, "More..." stays selected.
                             For Idx = 0 To Tool.Items.Count - 1
-                                CItem = CType(Tool.Items(Idx), ComboItem)
+                                CItem = CType(Tool.Items(Idx), DevComponents.Editors.ComboItem)
                                 If CType(CItem.Tag, Integer) = oldIdx Then
                                     Tool.SelectedIndex = Idx
                                     Exit For
@@ -506,7 +506,7 @@ Partial Module Tools
                             Exit Sub
                         End If
                     Else
-                        tValue = Str(CType(Tool.SelectedItem, ComboItem).Tag)
+                        tValue = Str(CType(Tool.SelectedItem, DevComponents.Editors.ComboItem).Tag)
                     End If
 
                     If selCount > 0 Then
@@ -553,7 +553,7 @@ Partial Module Tools
             Cbox = frmMain.DotNetBarManager1.GetItem("ID_RE_Color")
 
             Dim Idx As Integer
-            Dim CItem As ComboItem
+            Dim CItem As DevComponents.Editors.ComboItem
 
             ' With no name given, the name and RGB text for the index are looked up, and the
             ' passed RGBstr is replaced.
@@ -572,7 +572,7 @@ Partial Module Tools
             RedlineSessionColors(UBound(RedlineSessionColors)).ColorNumber = ColorIndex
             RedlineSessionColors(UBound(RedlineSessionColors)).RGB = RGBstr
 
-            CItem = New ComboItem
+            CItem = New DevComponents.Editors.ComboItem
 
             CItem.Text = ColorName
             CItem.Tag = ColorIndex
@@ -588,7 +588,7 @@ Partial Module Tools
             If MakeCurrent = True Then
                 IsUpdatingTools = True
                 For Idx = 0 To Cbox.Items.Count - 1
-                    CItem = CType(Cbox.Items.Item(Idx), ComboItem)        'remember the Tag contains RL color index
+                    CItem = CType(Cbox.Items.Item(Idx), DevComponents.Editors.ComboItem)        'remember the Tag contains RL color index
                     If CType(CItem.Tag, Integer) = ColorIndex Then
                         Cbox.SelectedIndex = Idx
                         Application.DoEvents()

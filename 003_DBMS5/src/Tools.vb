@@ -296,7 +296,7 @@ Partial Module Tools
             Dim TDM As ThisTool = New ThisTool(frmMain.DotNetBarManager1)
 
             Try
-                st = GetFLStatus(gChannel, FLStatusTypeID.SELECT_COMMAND)
+                st = FLAPI.GetFLStatus(gChannel, FLStatusTypeID.SELECT_COMMAND)
 
                 '
                 'Toggle the select redline entity command
@@ -355,7 +355,7 @@ Partial Module Tools
                 'the ortho menu item
                 BB = BM.Items("ID_R_Ortho")
                 ' Any non-zero ortho status from the viewer counts as on.
-                BB.Checked = (GetFLStatus(gChannel, FLStatusTypeID.ORTHO) <> 0)
+                BB.Checked = (FLAPI.GetFLStatus(gChannel, FLStatusTypeID.ORTHO) <> 0)
             Catch ex As Exception
                 HandleError(True, ex, "", "ResetRedLinkToolStates")
             Finally
@@ -368,7 +368,7 @@ Partial Module Tools
     ''' </summary>
     Public Function GetSelectedTool() As String
         DebugOutput("in GetSelectedTool")
-        Dim toolid As Integer = GetFLStatus(gChannel, FLStatusTypeID.CURRENT_TOOL)
+        Dim toolid As Integer = FLAPI.GetFLStatus(gChannel, FLStatusTypeID.CURRENT_TOOL)
 
         Select Case toolid
             Case FLToolID.LINKED_BOX

@@ -215,3 +215,16 @@ Public Class BG_COLOR_ITEM
         Return sRet
     End Function
 End Class
+
+''' <summary>
+''' The ColorIndex values of BG_COLOR_ITEM, as its ToString and GetBGColorFromFLBGIndex read them.
+''' UNSET marks an entry that holds the current colour only; the options dialog ignores its
+''' selection as the -1 of initialisation.
+''' </summary>
+Public Enum BG_COLOR_PALETTE
+    BG_COLOR_UNSET = -1
+    BG_COLOR_BLACK = 0
+    BG_COLOR_WHITE = 1
+    BG_COLOR_GRAY = 2
+    BG_COLOR_CUSTOM = 100
+End Enum
