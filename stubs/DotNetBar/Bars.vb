@@ -25,7 +25,6 @@ Namespace DevComponents.DotNetBar
         Inherits EventArgs
         Public ReadOnly DockContainerItem As DockContainerItem
         Public Property RemoveDockTab As Boolean
-        Public Property Cancel As Boolean
         Public Sub New(ByVal item As DockContainerItem)
             DockContainerItem = item
         End Sub
@@ -38,7 +37,6 @@ Namespace DevComponents.DotNetBar
     ''' <summary>Holds the form's bars' items, finds them by name, dispatches shortcuts and raises the item events.</summary>
     Public Class DotNetBarManager
         Inherits Component
-        Private Shared ReadOnly sByForm As New Dictionary(Of Form, DotNetBarManager)
         Private mParentForm As Form
         Private ReadOnly mItems As Items
         Private ReadOnly mSites(8) As DockSite
@@ -254,6 +252,9 @@ Namespace DevComponents.DotNetBar
         Friend Sub OnItemLostFocus(ByVal item As BaseItem)
             RaiseEvent LostFocus(item, EventArgs.Empty)
         End Sub
+        Friend Sub OnItemTextChanged(ByVal item As BaseItem)
+            RaiseEvent ItemTextChanged(item, EventArgs.Empty)
+        End Sub
         Friend Sub OnTextBoxItemTextChanged(ByVal item As BaseItem)
             RaiseEvent TextBoxItemTextChanged(item, EventArgs.Empty)
         End Sub
@@ -268,10 +269,12 @@ Namespace DevComponents.DotNetBar
         End Sub
 
 #Region "Definition file"
+        Private Const DefinitionRoot As String = "BarDefinition"
+
         ''' <summary>Writes the manager's items and each bar's items to an XML file.</summary>
         Public Sub SaveDefinition(ByVal FileName As String)
             Dim doc As New XmlDocument()
-            Dim root As XmlElement = doc.CreateElement("DotNetBar")
+            Dim root As XmlElement = doc.CreateElement(DefinitionRoot)
             doc.AppendChild(root)
             WriteItems(root.AppendChild(doc.CreateElement("Items")), mItems)
             For Each b As Bar In Bars
@@ -290,6 +293,7 @@ Namespace DevComponents.DotNetBar
             Dim doc As New XmlDocument()
             doc.Load(FileName)
             Dim root As XmlElement = doc.DocumentElement
+            If root.Name <> DefinitionRoot Then Throw New FormatException(FileName & " is not a bar definition file.")
             Dim bars As Bars = Me.Bars
             For Each e As XmlElement In root.ChildNodes
                 If e.Name = "Items" Then
@@ -532,11 +536,23 @@ Namespace DevComponents.DotNetBar
         End Sub
 
         ''' <summary>A docked tool bar takes the size its items need.</summary>
-        Private Sub FitToStrip()
+        Friend Sub FitToStrip()
             If mStrip Is Nothing OrElse mStrip.Dock = DockStyle.Fill Then Return
             If Stretch Then mStrip.Width = Width
             If Stretch OrElse Dock <> DockStyle.None Then Return
-            Dim s As New Size(mStrip.PreferredSize.Width + 4, Math.Max(mStrip.PreferredSize.Height, 25))
+            ' Mono's preferred strip size leaves out the item margins, so the width is summed here.
+            Dim w As Integer = mStrip.Padding.Horizontal + mStrip.GripRectangle.Width + mStrip.GripMargin.Horizontal + 4
+            Dim h As Integer = 25
+            For Each v As ToolStripItem In mStrip.Items
+                Dim i As BaseItem = TryCast(v.Tag, BaseItem)
+                If i IsNot Nothing AndAlso Not i.Visible Then Continue For
+                Dim ps As Size = v.GetPreferredSize(Size.Empty)
+                w += ps.Width + v.Margin.Horizontal
+                h = Math.Max(h, ps.Height + v.Margin.Vertical + mStrip.Padding.Vertical)
+            Next
+            mStrip.AutoSize = False
+            mStrip.Size = New Size(w, h)
+            Dim s As New Size(w, h)
             If s = Size Then Return
             Size = s
             If Parent IsNot Nothing Then Parent.PerformLayout()
@@ -634,7 +650,7 @@ Namespace DevComponents.DotNetBar
         Public Sub CloseDockTab(ByVal item As DockContainerItem)
             Dim e As New DockTabClosingEventArgs(item) With {.RemoveDockTab = True}
             RaiseEvent DockTabClosing(Me, e)
-            If e.Cancel OrElse Not e.RemoveDockTab Then Return
+            If Not e.RemoveDockTab Then Return
             mItems.Remove(item)
         End Sub
 #End Region
@@ -685,6 +701,7 @@ Namespace DevComponents.DotNetBar
                 Dim bars As List(Of Bar) = Controls.OfType(Of Bar)().Where(Function(b) b.Visible AndAlso b.Dock = DockStyle.None).OrderBy(Function(b) b.DockLine).ThenBy(Function(b) b.Left).ToList()
                 Dim y As Integer = 0, x As Integer = 0, rowH As Integer = 0, line As Integer = Integer.MinValue
                 For Each b As Bar In bars
+                    b.FitToStrip()
                     If b.DockLine <> line OrElse (x > 0 AndAlso x + b.Width > Width) Then
                         y += rowH : x = 0 : rowH = 0 : line = b.DockLine
                     End If

@@ -48,6 +48,48 @@ Namespace DevComponents.DotNetBar
             End Get
         End Property
 
+        Private mDown As Boolean
+
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            mDown = (e.Button = MouseButtons.Left)
+            MyBase.OnMouseDown(e)
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+            mDown = False
+            MyBase.OnMouseUp(e)
+            Invalidate()
+        End Sub
+
+        ''' <summary>The button paints its own caption, which Mono leaves out on low buttons.</summary>
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            Dim g As Graphics = e.Graphics
+            Dim r As Rectangle = ClientRectangle
+            ControlPaint.DrawButton(g, r, If(Not Enabled, ButtonState.Inactive, If(mDown OrElse Checked, ButtonState.Pushed, ButtonState.Normal)))
+            If BackColor.A = 255 AndAlso BackColor <> SystemColors.Control Then
+                Using b As New SolidBrush(BackColor) : g.FillRectangle(b, Rectangle.Inflate(r, -2, -2)) : End Using
+            End If
+            Dim textRect As Rectangle = Rectangle.Inflate(r, -3, 0)
+            If Image IsNot Nothing Then
+                Dim iy As Integer = (Height - Image.Height) \ 2
+                If Text = "" Then
+                    g.DrawImage(Image, (Width - Image.Width) \ 2, iy, Image.Width, Image.Height)
+                Else
+                    g.DrawImage(Image, 4, iy, Image.Width, Image.Height)
+                    textRect = New Rectangle(Image.Width + 6, 0, Width - Image.Width - 9, Height)
+                End If
+            End If
+            Dim flags As TextFormatFlags = TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.NoClipping
+            If mSubItems.Count > 0 Then textRect.Width -= 10
+            TextRenderer.DrawText(g, Text, Font, textRect, If(Enabled, ForeColor, SystemColors.GrayText), flags)
+            If mSubItems.Count > 0 Then
+                Dim x As Integer = Width - 11, y As Integer = Height \ 2 - 1
+                g.FillPolygon(If(Enabled, SystemBrushes.ControlText, SystemBrushes.GrayText), {New Point(x, y), New Point(x + 6, y), New Point(x + 3, y + 3)})
+            End If
+            If Focused AndAlso ShowFocusCues Then ControlPaint.DrawFocusRectangle(g, Rectangle.Inflate(r, -3, -3))
+        End Sub
+
         Protected Overrides Sub OnClick(ByVal e As EventArgs)
             MyBase.OnClick(e)
             If mSubItems.Count > 0 AndAlso AutoExpandOnClick Then
@@ -101,7 +143,7 @@ Namespace DevComponents.DotNetBar.Controls
                 MyBase.OnPaint(e)
                 Return
             End If
-            e.Graphics.Clear(If(BackgroundStyle.BackColor.IsEmpty, BackColor, BackgroundStyle.BackColor))
+            If BackgroundStyle.BackColor.A = 255 Then e.Graphics.Clear(BackgroundStyle.BackColor)
             Dim y As Integer = (Height - 13) \ 2
             ControlPaint.DrawRadioButton(e.Graphics, 0, y, 13, 13, If(Checked, ButtonState.Checked, ButtonState.Normal) Or If(Enabled, ButtonState.Normal, ButtonState.Inactive))
             TextRenderer.DrawText(e.Graphics, Text, Font, New Rectangle(16, 0, Width - 16, Height), If(Enabled, ForeColor, SystemColors.GrayText), TextFormatFlags.VerticalCenter Or TextFormatFlags.Left)
@@ -230,7 +272,6 @@ Namespace DevComponents.DotNetBar
     Public Class ExpandedChangeEventArgs
         Inherits EventArgs
         Public ReadOnly NewExpandedValue As Boolean
-        Public Property Cancel As Boolean
         Public Sub New(ByVal newValue As Boolean)
             NewExpandedValue = newValue
         End Sub
@@ -301,7 +342,6 @@ Namespace DevComponents.DotNetBar
                 If value = mExpanded Then Return
                 Dim e As New ExpandedChangeEventArgs(value)
                 RaiseEvent ExpandedChanging(Me, e)
-                If e.Cancel Then Return
                 If value Then
                     mExpanded = True
                     If mExpandedBounds.Width > 0 OrElse mExpandedBounds.Height > 0 Then Size = mExpandedBounds.Size

@@ -77,6 +77,7 @@ Namespace DevComponents.DotNetBar
         End Sub
 
         Protected Overrides Sub OnInsertComplete(ByVal index As Integer, ByVal value As Object)
+            If Not TypeOf Me Is Items Then CType(value, BaseItem).mContainer = Me
             Attach(CType(value, BaseItem))
             If Not mBatch Then OnChanged()
         End Sub
@@ -118,6 +119,7 @@ Namespace DevComponents.DotNetBar
         Inherits Component
         Friend mParent As BaseItem
         Friend mOwner As Object
+        Friend mContainer As SubItemsCollection
         Friend ReadOnly Views As New List(Of ToolStripItem)
         Private Shared sInGlobal As Boolean
         Private mSubItems As SubItemsCollection
@@ -293,14 +295,15 @@ Namespace DevComponents.DotNetBar
         End Function
 
         Friend Overridable Sub UpdateView(ByVal v As ToolStripItem)
-            v.Text = mText
+            ' A host's Text is its control's text, which the control keeps itself.
+            If Not TypeOf v Is ToolStripControlHost Then v.Text = mText
             v.ToolTipText = mTooltip
             v.Enabled = mEnabled
             v.Visible = mVisible
         End Sub
 
         ''' <summary>Adds this item's views to a strip; containers add their sub items instead.</summary>
-        Friend Overridable Sub AddViews(ByVal target As ToolStripItemCollection, ByVal inMenu As Boolean)
+        Friend Overridable Sub AddViews(ByVal target As List(Of ToolStripItem), ByVal inMenu As Boolean)
             Dim v As ToolStripItem = CreateView(inMenu)
             v.Tag = Me
             Views.Add(v)
@@ -324,13 +327,11 @@ Namespace DevComponents.DotNetBar
         Private mImageIndex As Integer = -1
         Private mImage As Image
         Public ReadOnly Property Shortcuts As New List(Of eShortcut)
-        Public ReadOnly Property ColorScheme As New ColorScheme
         Public Property OptionGroup As String = ""
         Public Property ImagePaddingHorizontal As Integer
         Public Property ImagePosition As eImagePosition
         Public Property FontBold As Boolean
         Public Property ForeColor As Color = Color.Empty
-        Public Property AutoExpandOnClick As Boolean
         ''' <summary>True while the drop-down arrow part of the button is being used.</summary>
         Public Property IsMouseOverExpand As Boolean
 
@@ -432,9 +433,8 @@ Namespace DevComponents.DotNetBar
 
         Friend Overrides Sub RaiseClick()
             If OptionGroup <> "" Then
-                Dim siblings As IEnumerable = If(Parent IsNot Nothing, CType(Parent.SubItems, IEnumerable), If(ContainerBar IsNot Nothing, ContainerBar.Items, Nothing))
-                If siblings IsNot Nothing Then
-                    For Each o As BaseItem In siblings
+                If mContainer IsNot Nothing Then
+                    For Each o As BaseItem In mContainer
                         Dim b As ButtonItem = TryCast(o, ButtonItem)
                         If b IsNot Nothing AndAlso b IsNot Me AndAlso b.OptionGroup = OptionGroup Then b.Checked = False
                     Next
@@ -448,7 +448,7 @@ Namespace DevComponents.DotNetBar
             MyBase.UpdateView(v)
             Dim img As Image = ShownImage()
             v.Image = img
-            v.Font = New Font(If(v.Owner IsNot Nothing, v.Owner.Font, SystemFonts.MenuFont), If(FontBold, FontStyle.Bold, FontStyle.Regular))
+            If FontBold AndAlso Not v.Font.Bold Then v.Font = New Font(v.Font, FontStyle.Bold)
             If Not ForeColor.IsEmpty Then v.ForeColor = ForeColor
             If TypeOf v Is ToolStripMenuItem Then
                 Dim mi As ToolStripMenuItem = CType(v, ToolStripMenuItem)
@@ -468,11 +468,13 @@ Namespace DevComponents.DotNetBar
         Private ReadOnly mCombo As New DevComponents.DotNetBar.Controls.ComboBoxEx With {.DropDownStyle = ComboBoxStyle.DropDownList, .DrawMode = DrawMode.OwnerDrawFixed, .Width = 100}
         Public Property DropDownHeight As Integer
         Private mComboWidth As Integer = 100
-        Public Event SelectedIndexChanged As EventHandler
 
         Public Sub New()
-            AddHandler mCombo.SelectedIndexChanged, Sub() RaiseEvent SelectedIndexChanged(Me, EventArgs.Empty)
             AddHandler mCombo.SelectionChangeCommitted, Sub() RaiseClick()
+            AddHandler mCombo.TextChanged, Sub()
+                                               Dim m As DotNetBarManager = Manager
+                                               If m IsNot Nothing Then m.OnItemTextChanged(Me)
+                                           End Sub
             AddHandler mCombo.LostFocus, Sub()
                                              Dim m As DotNetBarManager = Manager
                                              If m IsNot Nothing Then m.OnItemLostFocus(Me)
@@ -552,7 +554,6 @@ Namespace DevComponents.DotNetBar
 
         Friend Overrides Sub UpdateView(ByVal v As ToolStripItem)
             MyBase.UpdateView(v)
-            v.Text = ""
             v.Width = mComboWidth
         End Sub
     End Class
@@ -610,7 +611,6 @@ Namespace DevComponents.DotNetBar
 
         Friend Overrides Sub UpdateView(ByVal v As ToolStripItem)
             MyBase.UpdateView(v)
-            v.Text = ""
             v.Size = New Size(mTextBoxWidth, mTextBox.Height)
         End Sub
     End Class
@@ -622,14 +622,6 @@ Namespace DevComponents.DotNetBar
         Private mImageIndex As Integer = -1
         Public Property PaddingLeft As Integer
         Public Property Size As Size
-
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal sItemName As String, ByVal ItemText As String)
-            Name = sItemName
-            Text = ItemText
-        End Sub
 
         Public Property Width As Integer
             Get
@@ -675,7 +667,7 @@ Namespace DevComponents.DotNetBar
     ''' <summary>Groups sub items; they are shown in its place.</summary>
     Public Class ItemContainer
         Inherits BaseItem
-        Friend Overrides Sub AddViews(ByVal target As ToolStripItemCollection, ByVal inMenu As Boolean)
+        Friend Overrides Sub AddViews(ByVal target As List(Of ToolStripItem), ByVal inMenu As Boolean)
             ItemViews.Append(target, SubItems, inMenu)
         End Sub
     End Class
@@ -717,7 +709,7 @@ Namespace DevComponents.DotNetBar
             Name = sName
         End Sub
 
-        Friend Overrides Sub AddViews(ByVal target As ToolStripItemCollection, ByVal inMenu As Boolean)
+        Friend Overrides Sub AddViews(ByVal target As List(Of ToolStripItem), ByVal inMenu As Boolean)
             Dim m As DotNetBarManager = Manager
             Dim f As Form = If(m Is Nothing, Nothing, m.ParentForm)
             If f Is Nothing OrElse Not Visible Then Return
@@ -782,6 +774,13 @@ Namespace DevComponents.DotNetBar
         Inherits ToolStripControlHost
         Public Sub New(ByVal c As Control)
             MyBase.New(c)
+            ' The form's auto-scaling resizes the control; the host follows it.
+            AddHandler c.SizeChanged, Sub()
+                                          If Not AutoSize AndAlso c.Size <> Size Then
+                                              Size = c.Size
+                                              If Owner IsNot Nothing Then Owner.PerformLayout()
+                                          End If
+                                      End Sub
         End Sub
         Public Overrides Function GetPreferredSize(ByVal constrainingSize As Size) As Size
             Return If(AutoSize, MyBase.GetPreferredSize(constrainingSize), Size)
@@ -801,19 +800,29 @@ Namespace DevComponents.DotNetBar
                 GC.SuppressFinalize(h)
                 sHosts.Add(c, h)
             End If
-            If h.Owner IsNot Nothing Then h.Owner.Items.Remove(h)
             Return h
         End Function
         ''' <summary>Replaces the content of a strip by the views of the items.</summary>
         Public Sub Fill(ByVal target As ToolStripItemCollection, ByVal items As SubItemsCollection, ByVal inMenu As Boolean)
             Detach(target)
-            target.Clear()
-            Append(target, items, inMenu)
+            Dim views As New List(Of ToolStripItem)
+            Append(views, items, inMenu)
+            ' Views kept from before stay in place: Mono draws a re-added combo box host blank.
+            For Each v As ToolStripItem In target.Cast(Of ToolStripItem).ToArray()
+                If Not views.Contains(v) Then target.Remove(v)
+            Next
+            For n As Integer = 0 To views.Count - 1
+                Dim v As ToolStripItem = views(n)
+                If n < target.Count AndAlso target(n) Is v Then Continue For
+                If target.Contains(v) Then target.Remove(v)
+                If v.Owner IsNot Nothing AndAlso v.Owner.Items.Contains(v) Then v.Owner.Items.Remove(v)
+                target.Insert(n, v)
+            Next
         End Sub
 
-        Public Sub Append(ByVal target As ToolStripItemCollection, ByVal items As SubItemsCollection, ByVal inMenu As Boolean)
+        Public Sub Append(ByVal target As List(Of ToolStripItem), ByVal items As SubItemsCollection, ByVal inMenu As Boolean)
             For Each i As BaseItem In items
-                If i.BeginGroup AndAlso target.Count > 0 Then
+                If i.BeginGroup AndAlso target.Count > 0 AndAlso Not TypeOf i Is MdiWindowListItem Then
                     Dim sep As New ToolStripSeparator() With {.Tag = i, .Visible = i.Visible}
                     i.Views.Add(sep)
                     target.Add(sep)

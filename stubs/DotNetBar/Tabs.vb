@@ -28,7 +28,6 @@ Namespace DevComponents.DotNetBar
 
     Public Class TabStripActionEventArgs
         Inherits EventArgs
-        Public Property Cancel As Boolean
     End Class
 
     Public Delegate Sub TabStripTabChangingEventHandler(ByVal sender As Object, ByVal e As TabStripTabChangingEventArgs)
@@ -50,7 +49,6 @@ Namespace DevComponents.DotNetBar
         Friend Bounds As Rectangle
         Public Event Click As EventHandler
         Public Event MouseUp As MouseEventHandler
-        Public Event MouseDown As MouseEventHandler
         Public Event MouseEnter As EventHandler
         Public Event MouseLeave As EventHandler
 
@@ -108,9 +106,6 @@ Namespace DevComponents.DotNetBar
         End Sub
         Friend Sub OnMouseUp(ByVal e As MouseEventArgs)
             RaiseEvent MouseUp(Me, e)
-        End Sub
-        Friend Sub OnMouseDown(ByVal e As MouseEventArgs)
-            RaiseEvent MouseDown(Me, e)
         End Sub
         Friend Sub OnMouseEnter()
             RaiseEvent MouseEnter(Me, EventArgs.Empty)
@@ -280,7 +275,6 @@ Namespace DevComponents.DotNetBar
             MyBase.OnMouseDown(e)
             Dim t As TabItem = TabAt(e.Location)
             If t Is Nothing Then Return
-            t.OnMouseDown(e)
             If e.Button = MouseButtons.Left AndAlso CloseShown(t) AndAlso Rectangle.Inflate(CloseBox(t), 3, 3).Contains(e.Location) Then
                 Owner.SelectedTab = t
                 If Owner.SelectedTab Is t Then Owner.CloseTab(t)
@@ -486,7 +480,7 @@ Namespace DevComponents.DotNetBar
         Friend Sub CloseTab(ByVal t As TabItem)
             Dim e As New TabStripActionEventArgs()
             RaiseEvent TabItemClose(Me, e)
-            If Not e.Cancel AndAlso mTabs.Contains(t) Then mTabs.Remove(t)
+            If mTabs.Contains(t) Then mTabs.Remove(t)
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
