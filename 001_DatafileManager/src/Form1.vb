@@ -792,6 +792,86 @@ Partial Public Class Form1
     End Sub
 
 
+    ''' <summary>
+    ''' Carries the name, type and size shown in the properties box into the field. The Tags hold the field as
+    ''' GetFieldProperties loaded it. The indexes on the field are taken off and appended again afterwards.
+    ''' </summary>
+    Private Sub btnModifyField_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim OldName, NewName As String
+        Dim OldType, NewType As DAO.DataTypeEnum
+        Dim OldSize As Integer = 0
+        Dim NewSize As Integer = 0
+        Dim WhatChanged As Integer = 0
+        Dim ThisTable As DAO.TableDef
+        Dim ThisField As DAO.Field
+        Dim ThisIndex As DAO.Index
+        Dim Rs As DAO.Recordset
+        Dim FieldValue As Object
+
+        If lstFields.SelectedIndex < 0 Or cboDataType.SelectedIndex < 0 Then Exit Sub
+        OldName = CStr(txtFieldName.Tag)
+        NewName = txtFieldName.Text
+        OldType = CType(cboDataType.Tag, DAO.DataTypeEnum)
+        NewType = CType(cboDataType.Items(cboDataType.SelectedIndex), DATA_TYPE_ITEM).FieldType
+        If Not txtFieldSize.Tag Is Nothing Then OldSize = CInt(txtFieldSize.Tag)
+        If NewName = "" Then
+            MsgBox("You must enter a field name!", MsgBoxStyle.Exclamation, "Entry Error")
+            Exit Sub
+        End If
+        If LCase(NewName) <> LCase(OldName) And FieldExists(NewName) Then
+            MsgBox("This field name already exists in this table!", MsgBoxStyle.Exclamation, "Entry Error")
+            Exit Sub
+        End If
+        If NewType = DAO.DataTypeEnum.dbText Then
+            If Val(txtFieldSize.Text) < 1 Or Not Byte.TryParse(txtFieldSize.Text, Nothing) Then
+                MsgBox("You must enter value between 1 and 255 for a field size!", MsgBoxStyle.Exclamation, "Entry Error")
+                Exit Sub
+            End If
+            NewSize = CInt(txtFieldSize.Text)
+            If NewSize <> OldSize Then WhatChanged = WhatChanged Or ChangeType.SizeChanged
+        End If
+        If NewName <> OldName Then WhatChanged = WhatChanged Or ChangeType.NameChanged
+        If NewType <> OldType Then WhatChanged = WhatChanged Or ChangeType.TypeChanged
+        If WhatChanged = 0 Then Exit Sub
+
+        Try
+            If (WhatChanged And (ChangeType.TypeChanged Or ChangeType.SizeChanged)) <> 0 Then
+                If Not LookupCanHandleNewProperties(OldName, WhatChanged, OldType, NewType, OldSize, NewSize) Then Exit Sub
+                ' The values already in the table are checked against the new type and size; the user is asked once.
+                Rs = CurDb.OpenRecordset("Select * From [" & CurTableName & "]", DAO.RecordsetTypeEnum.dbOpenSnapshot)
+                Do While Not Rs.EOF
+                    FieldValue = Rs.Fields(OldName).Value
+                    If Not IsDBNull(FieldValue) AndAlso ValueIsOK(CStr(FieldValue), NewType, NewSize) <> ValueCheck.OK Then
+                        If MsgBox("Some of the values in this field will not be valid if you continue with this change!" & vbCrLf & vbCrLf & _
+                            "Are you sure you want to change this field's properties?", MsgBoxStyle.Critical Or MsgBoxStyle.YesNo, "Field Properties Error") <> MsgBoxResult.Yes Then Exit Sub
+                        Exit Do
+                    End If
+                    Rs.MoveNext()
+                Loop
+                Rs.Close()
+            End If
+
+            Dim SavedIndexes() As DAO.Index = GetIndexesForThisField(OldName, NewName)
+            ThisTable = CurDb.TableDefs(CurTableName)
+            ThisField = ThisTable.Fields(OldName)
+            If (WhatChanged And ChangeType.NameChanged) <> 0 Then ThisField.Name = NewName
+            If (WhatChanged And ChangeType.TypeChanged) <> 0 Then ThisField.Type = NewType
+            If (WhatChanged And ChangeType.SizeChanged) <> 0 Then ThisField.Size = NewSize
+            For Each ThisIndex In SavedIndexes
+                ThisTable.Indexes.Append(ThisIndex)
+            Next
+            If (WhatChanged And ChangeType.NameChanged) <> 0 Then
+                FixViewMapForField(OldName, NewName)
+                FixLookupAndAttributeData(OldName, NewName)
+            End If
+        Catch ex As Exception
+            HandleError(True, ex, "", "btnModifyField_Click")
+        Finally
+            GetFieldsForTable(CurTableName)
+            FillIndexCombo(cboIndexes)
+        End Try
+    End Sub
+
     Private Sub btnSaveFieldPosition_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveFieldPosition.Click
         Dim index As Integer
         Dim ThisTable As DAO.TableDef

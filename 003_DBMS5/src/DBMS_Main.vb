@@ -2118,8 +2118,8 @@ Module DBMS_Main
     Private Sub CreateDBFromTemplate()
 
         Dim cmdString As String
-        Dim datamanName As String = gVars.AppPath & "\DatafileManager.exe"
-        cmdString = "IsAdmin|CreateDB|ASF=" & gVars.AppSettingsFolder
+        Dim datamanName As String = IO.Path.Combine(gVars.AppPath, "DatafileManager.exe")
+        cmdString = "IsAdmin|CreateDB|ASF=" & gVars.AppSettingsFolder.TrimEnd("\"c)
         If isDebug Then
             cmdString &= "|DEBUG"
         End If
@@ -2145,9 +2145,9 @@ Module DBMS_Main
         If gDB.CurDataBaseType = DB_TYPE.Access2007 Then
             datamanName = gVars.AppPath & "\DatafileManager2007.exe"
         Else
-            datamanName = gVars.AppPath & "\DatafileManager.exe"
+            datamanName = IO.Path.Combine(gVars.AppPath, "DatafileManager.exe")
         End If
-        cmdString = "IsAdmin|ASF=" & gVars.AppSettingsFolder
+        cmdString = "IsAdmin|ASF=" & gVars.AppSettingsFolder.TrimEnd("\"c)
         Dim TempDatabaseFile As String = "", TempTableName As String = ""
         If Not CurDb Is Nothing Then
             cmdString &= "|DB=" & CurDb.DataFile

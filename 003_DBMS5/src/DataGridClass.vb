@@ -1598,7 +1598,7 @@ Public Class DataGridClass
             mDataView = NewDataView
 
             ' Clear out the grid control and refresh
-            mDataGrid.DataSource = ""
+            mDataGrid.DataSource = Nothing
             mDataGrid.Refresh()
 
             ' Now add in the new table and bind and auto resize

@@ -35,6 +35,10 @@ Public Module Behind
         gDB.HasEditPermission = 1
         ' GetSettingsDB's first step (it then asks the host for the Windows folder):
         File.Copy(gVars.AppPath & "\" & gDB.UserSettingsDBTemplate, gDB.SettingsFile)
+        ' The search panel's legend colours as GetSavedLegendColors sets them before it reads the
+        ' settings library:
+        gDB.LegendColors = New LEGEND_COLORS With {.BooleanType = Color.Green, .DateType = Color.Cyan,
+                                                   .NumericType = Color.Magenta, .TextType = Color.Yellow}
 
         ' No data objects left over from another test.
         CurDb = Nothing
@@ -47,12 +51,19 @@ Public Module Behind
         dGridAll = Nothing
     End Sub
 
-    ''' <summary>The main form and data panel as DBMSMain makes them (made once, kept).</summary>
+    Private mFormMadeUp As Form1
+
+    ''' <summary>
+    ''' The main form as DBMSMain makes it (made once, kept) with its data panel, and the tabular
+    ''' edit buttons its start timer adds.
+    ''' </summary>
     Public Function MainForm() As Form1
         If frmMain Is Nothing Then frmMain = New Form1
-        If DataTablePanel Is Nothing Then
+        If mFormMadeUp IsNot frmMain Then
+            mFormMadeUp = frmMain
             DataTablePanel = New DataTableClass(frmMain.pnlDataTable, frmMain.pnlDockedDataContainer, frmMain.Splitter2, frmMain, True)
             DataTablePanel.ControlToTriggerExpand = frmMain.tcData.TabStrip
+            CreateTabularEditButtons()
         End If
         Return frmMain
     End Function
