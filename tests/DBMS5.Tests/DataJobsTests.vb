@@ -1,6 +1,5 @@
 Imports System.Reflection
 Imports Mono.Data.Sqlite
-Imports DevComponents.DotNetBar
 
 ''' <summary>
 ''' DBMS5's data jobs on a copy of the shipped demo file: open, record jobs, delete, group update,
@@ -121,6 +120,20 @@ Public Class DataJobsTests
     End Sub
 
     ' ---- many records ----
+
+    ' The tabular Delete button deletes the rows selected in the grid, after Yes.
+    <Fact>
+    Public Sub DeleteSelectedRowsAfterYesRemovesThemFromTheFile()
+        OpenDemoTable()
+        Dim Grid = CType(GetType(DataGridClass).GetField("mDataGrid", Hidden).GetValue(dGridAll), DataGridView)
+        Grid.ClearSelection()
+        Grid.Rows(1).Selected = True
+        Grid.Rows(4).Selected = True
+        Dim Seen = Answering(Sub() ClickTabular("mbtnDelete"), Yes)
+
+        Assert.Equal({"Delete Records: Are you sure you wish to delete these records?"}, Seen)
+        Assert.Equal("1,3,4,6", Sql(CurDb.DataFile, "SELECT GROUP_CONCAT([ID]) FROM (SELECT [ID] FROM [FastLook] ORDER BY [ID])"))
+    End Sub
 
     ' Delete the selected (searched) records, then the tabular Save posts the deletes.
     <Fact>
