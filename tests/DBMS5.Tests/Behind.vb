@@ -12,6 +12,12 @@ Public Module Behind
 
     ''' <summary>Sets what DBMSMain sets once the checks have passed, on a fresh settings folder.</summary>
     Public Sub StartBehindTheChecks()
+        ' Another test's extra tabs go first, while its table is still the current one.
+        If frmMain IsNot Nothing Then
+            For i As Integer = frmMain.tcData.Tabs.Count - 1 To 1 Step -1
+                frmMain.tcData.Tabs.Remove(frmMain.tcData.Tabs.Item(i))
+            Next
+        End If
         TestFolder = Path.Combine(Path.GetTempPath(), "DBMS5.Tests", Guid.NewGuid().ToString("N")) & "/"
         Directory.CreateDirectory(TestFolder & "Logs")
 
@@ -66,6 +72,45 @@ Public Module Behind
             CreateTabularEditButtons()
         End If
         Return frmMain
+    End Function
+
+    ''' <summary>
+    ''' A copy of the demo file (or DataFile, changed first by Prepare if given) opened as
+    ''' OpenThisTable opens it for a user with edit permission (OpenThisTable itself is joined to
+    ''' the host: ChangeDemoPath reads the FastLook settings library), with the status bar and the
+    ''' single-record panel the start makes.
+    ''' </summary>
+    Public Function OpenDemoTable(Optional ByVal DataFile As String = Nothing, Optional ByVal Prepare As Action(Of String) = Nothing) As DataTable
+        Dim Seen = Answering(
+            Sub()
+                If DataFile Is Nothing Then
+                    StartBehindTheChecks()
+                    DataFile = CopyDataFile("fldbdemo.mdb")
+                End If
+                MainForm()
+                StatusBar = New StatusBarHandler(frmMain.StatusBar1)
+                SingleRecordObj = New DBMS_DataPanelClass(frmMain.TabControlPanel_Data)
+                SingleRecordObj.HasEditPermission = gDB.HasEditPermission
+                SingleRecordObj.MaximumNumberOfLines = gDB.MaxDisplayLines
+                ReportObj = Nothing
+
+                If Prepare IsNot Nothing Then Prepare(DataFile)
+                CurDb = New DBMS_DataClass.Database
+                Assert.True(CurDb.OpenDatabase(DataFile))
+                CurTable = CurDb.OpenTable("FastLook", CBool(gDB.HasEditPermission * -1), True)
+                dGridAll = New DataGridClass(frmMain.TabControlPanel_DataAll, FormBackgroundColor, "")
+                With dGridAll
+                    .EditEnabled = False
+                    .DataView = CurTable.DefaultView
+                    .ViewType = DataGridClass.VIEW_TYPE.AllRecords
+                    .TabItem = frmMain.tbDataAll
+                    frmMain.tbDataAll.Tag = dGridAll
+                End With
+                SingleRecordObj.DataView = CurTable.DefaultView
+                frmMain.tcData.SelectedTabIndex = 0
+            End Sub)
+        Assert.Empty(Seen)
+        Return CurTable
     End Function
 
     ''' <summary>Copies a data file shipped beside DBMS5.exe into this test's folder; gives its path.</summary>

@@ -194,43 +194,6 @@ Public Class DataJobs2Tests
 
 #Region "Helpers"
 
-    ''' <summary>
-    ''' A fresh copy of the demo file, its table opened for editing as the current table and shown
-    ''' in the all-records tab and the single-record panel, as OpenThisTable leaves it (OpenThisTable
-    ''' itself is joined to the host: ChangeDemoPath reads the FastLook settings library). Before
-    ''' it, what the start sets up beyond the host: GetSavedLegendColors' defaults, Form1_Load's
-    ''' status bar, the single-record panel.
-    ''' </summary>
-    Private Function OpenDemoTable(Optional ByVal DataFile As String = Nothing) As DataTable
-        If DataFile Is Nothing Then
-            StartBehindTheChecks()
-            DataFile = CopyDataFile("fldbdemo.mdb")
-        End If
-        Dim Seen = Answering(
-            Sub()
-                MainForm()
-                gDB.LegendColors = New LEGEND_COLORS With {.BooleanType = Color.Green, .DateType = Color.Cyan, .NumericType = Color.Magenta, .TextType = Color.Yellow}
-                StatusBar = New StatusBarHandler(frmMain.StatusBar1)
-                SingleRecordObj = New DBMS_DataPanelClass(frmMain.TabControlPanel_Data)
-                ReportObj = Nothing
-                CurDb = New DBMS_DataClass.Database
-                Assert.True(CurDb.OpenDatabase(DataFile))
-                CurTable = CurDb.OpenTable("FastLook", True)
-                dGridAll = New DataGridClass(frmMain.TabControlPanel_DataAll, FormBackgroundColor, "")
-                dGridAll.DataView = CurTable.DefaultView
-                dGridAll.ViewType = DataGridClass.VIEW_TYPE.AllRecords
-                dGridAll.TabItem = frmMain.tbDataAll
-                frmMain.tbDataAll.Tag = dGridAll
-                SingleRecordObj.DataView = CurTable.DefaultView
-                For i As Integer = frmMain.tcData.Tabs.Count - 1 To 1 Step -1
-                    frmMain.tcData.Tabs.Remove(frmMain.tcData.Tabs.Item(i))
-                Next
-                frmMain.tcData.SelectedTabIndex = 0
-            End Sub)
-        Assert.Empty(Seen)
-        Return CurTable
-    End Function
-
     Private Function SettingsQueryRows() As Integer
         Dim Settings As New DBMS_DataClass.Database
         Assert.True(Settings.OpenDatabase(gDB.SettingsFile))

@@ -226,7 +226,7 @@ Public Class DataJobsTests
     ' Issue 9.7: "true" in a Yes/No field finds the rows that are true.
     <Fact>
     Public Sub SearchForTrueFindsTheTrueRows()
-        OpenDemoTable(Sub(File) Sql(File, "ALTER TABLE [FastLook] ADD COLUMN [Approved] BIT; UPDATE [FastLook] SET [Approved] = [ID] % 2"))
+        OpenDemoTable(Prepare:=Sub(File) Sql(File, "ALTER TABLE [FastLook] ADD COLUMN [Approved] BIT; UPDATE [FastLook] SET [Approved] = [ID] % 2"))
         Search("Approved", "true")
 
         Dim Grid = CType(frmMain.tcData.SelectedTab.Tag, DataGridClass)
@@ -245,40 +245,6 @@ Public Class DataJobsTests
     End Sub
 
     ' ---- helpers ----
-
-    ''' <summary>
-    ''' A copy of the demo file (changed first by Prepare, if given) opened as OpenThisTable opens
-    ''' it for a user with edit permission, with the single-record panel the start makes.
-    ''' </summary>
-    Private Sub OpenDemoTable(Optional ByVal Prepare As Action(Of String) = Nothing)
-        ' Another test's extra tabs go first, while its table is still the current one.
-        If frmMain IsNot Nothing Then
-            For i As Integer = frmMain.tcData.Tabs.Count - 1 To 1 Step -1
-                frmMain.tcData.Tabs.Remove(frmMain.tcData.Tabs.Item(i))
-            Next
-        End If
-        StartBehindTheChecks()
-        MainForm()
-        SingleRecordObj = New DBMS_DataPanelClass(frmMain.TabControlPanel_Data)
-        SingleRecordObj.HasEditPermission = gDB.HasEditPermission
-        SingleRecordObj.MaximumNumberOfLines = gDB.MaxDisplayLines
-
-        Dim File = CopyDataFile("fldbdemo.mdb")
-        If Prepare IsNot Nothing Then Prepare(File)
-        CurDb = New DBMS_DataClass.Database
-        Assert.True(CurDb.OpenDatabase(File))
-        CurTable = CurDb.OpenTable("FastLook", CBool(gDB.HasEditPermission * -1), True)
-        dGridAll = New DataGridClass(frmMain.TabControlPanel_DataAll, FormBackgroundColor, "")
-        With dGridAll
-            .EditEnabled = False
-            .DataView = CurTable.DefaultView
-            .ViewType = DataGridClass.VIEW_TYPE.AllRecords
-            .TabItem = frmMain.tbDataAll
-            frmMain.tbDataAll.Tag = dGridAll
-        End With
-        SingleRecordObj.DataView = CurTable.DefaultView
-        frmMain.tcData.SelectedTabIndex = 0
-    End Sub
 
     ''' <summary>Types into the single-record panel's edit field for this column.</summary>
     Private Sub TypeInto(ByVal Field As String, ByVal Text As String)
