@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Asks for the page to go to. The caller writes the current page into Label1 and the page count
-''' into Tag, and reads txtPage after OK.
+''' into Tag, and reads txtPage after OK (the engine is handed what Val makes of it).
 ''' </summary>
 Public Class GoToForm
     Public Sub New()
@@ -13,12 +13,6 @@ Public Class GoToForm
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        ' Only a page from 1 to the count in Tag is taken; otherwise the form stays open.
-        Dim Page As Double = Val(txtPage.Text)
-        If Page < 1 Or Page > CInt(Me.Tag) Then
-            MsgboxA("Enter a page from 1 to " & CStr(Me.Tag) & ".")
-            Exit Sub
-        End If
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Hide()
     End Sub

@@ -58,12 +58,12 @@ Public Class MAPI
     Private Declare Ansi Function MAPISendMail Lib "MAPI32.DLL" (ByVal Session As IntPtr, ByVal UIParam As IntPtr, ByVal Message As MapiMessage, ByVal Flags As Integer, ByVal Reserved As Integer) As Integer
 
     Private mhWnd As IntPtr
-    Private mAvailable As Boolean
     Private mInSession As Boolean
     Private mRecips As New List(Of MapiRecipDesc)
     Private mFiles As New List(Of MapiFileDesc)
-    Private mSubject As String = ""
-    Private mBody As String = ""
+    Public ReadOnly IsAvailable As Boolean
+    Public Subject As String = ""
+    Public MessageBodyText As String = ""
 
     ''' <summary>
     ''' hWnd is the window that owns any dialog the mail program shows.
@@ -72,36 +72,12 @@ Public Class MAPI
         mhWnd = New IntPtr(hWnd)
         Try
             Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows Messaging Subsystem")
-                mAvailable = Key IsNot Nothing AndAlso CStr(Key.GetValue("MAPI", "")) = "1"
+                IsAvailable = Key IsNot Nothing AndAlso CStr(Key.GetValue("MAPI", "")) = "1"
             End Using
         Catch
-            mAvailable = False
+            IsAvailable = False
         End Try
     End Sub
-
-    Public ReadOnly Property IsAvailable() As Boolean
-        Get
-            Return mAvailable
-        End Get
-    End Property
-
-    Public Property Subject() As String
-        Get
-            Return mSubject
-        End Get
-        Set(ByVal value As String)
-            mSubject = value
-        End Set
-    End Property
-
-    Public Property MessageBodyText() As String
-        Get
-            Return mBody
-        End Get
-        Set(ByVal value As String)
-            mBody = value
-        End Set
-    End Property
 
     ''' <summary>
     ''' Starts a new message with no recipients, attachments, subject or text. Returns False where
@@ -110,9 +86,9 @@ Public Class MAPI
     Public Function BeginSession() As Boolean
         mRecips.Clear()
         mFiles.Clear()
-        mSubject = ""
-        mBody = ""
-        mInSession = mAvailable
+        Subject = ""
+        MessageBodyText = ""
+        mInSession = IsAvailable
         Return mInSession
     End Function
 
@@ -141,8 +117,8 @@ Public Class MAPI
         If Not mInSession Then Exit Sub
         mInSession = False
         Dim Msg As New MapiMessage
-        Msg.Subject = mSubject
-        Msg.NoteText = mBody
+        Msg.Subject = Subject
+        Msg.NoteText = MessageBodyText
         Msg.RecipCount = mRecips.Count
         Msg.Recips = ToUnmanagedArray(mRecips)
         Msg.FileCount = mFiles.Count

@@ -20,7 +20,7 @@ End Structure
 
 Public Module CodeBase4
 
-    Public Const r4success As Short = 0, r4after As Short = 2, r4eof As Short = 3, r4locked As Short = 50
+    Private Const r4success As Short = 0, r4after As Short = 2, r4eof As Short = 3, r4locked As Short = 50
     Private Const LockBase As Long = 1000000000, MemoBlock As Integer = 64
     Private ReadOnly Enc As Encoding = Encoding.GetEncoding("iso-8859-1")
     Private ReadOnly Objects As New List(Of Object) ' handle n is Objects(n - 1)

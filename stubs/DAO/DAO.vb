@@ -6,8 +6,8 @@
 ' - Fields are the table's columns and OrdinalPosition is their order in the table; setting OrdinalPosition
 '   rebuilds the table in the new order, so the order persists.
 ' - DataTypeEnum <-> declared column type: dbBoolean BIT, dbByte TINYINT, dbInteger SMALLINT, dbLong INT,
-'   dbCurrency CURRENCY, dbSingle SINGLE, dbDouble DOUBLE, dbDate DATETIME, dbText VARCHAR(Size) (Size default 50,
-'   max 255), dbLongBinary BLOB, dbMemo MEMO, dbGUID GUID. dbLong with FieldAttributeEnum.dbAutoIncrField is
+'   5 CURRENCY, dbSingle SINGLE, dbDouble DOUBLE, dbDate DATETIME, dbText VARCHAR(Size) (Size default 50,
+'   max 255), 11 BLOB, dbMemo MEMO, 15 GUID. dbLong with FieldAttributeEnum.dbAutoIncrField is
 '   INTEGER PRIMARY KEY AUTOINCREMENT. A field's Required is NOT NULL; default values are not kept.
 ' - An Index is an SQLite index: CREATE [UNIQUE] INDEX [<table>.<name>] ON [<table>] ([col], ...); its Name is the
 '   part after the first ".". Primary (written as UNIQUE) reads back as: unique and (named "PrimaryKey" or its only
@@ -26,15 +26,12 @@ Public Enum DataTypeEnum
     dbByte = 2
     dbInteger = 3
     dbLong = 4
-    dbCurrency = 5
     dbSingle = 6
     dbDouble = 7
     dbDate = 8
     dbBinary = 9
     dbText = 10
-    dbLongBinary = 11
     dbMemo = 12
-    dbGUID = 15
     dbDecimal = 20
 End Enum
 
@@ -55,20 +52,43 @@ Friend Module Jet
     ''' <summary>Declared column type of each DataTypeEnum value (dbText is VARCHAR(Size)).</summary>
     Friend ReadOnly TypeWords() As String = {"", "BIT", "TINYINT", "SMALLINT", "INT", "CURRENCY", "SINGLE", "DOUBLE", "DATETIME", "", "VARCHAR", "BLOB", "MEMO", "", "", "GUID"}
 
-    Friend Function Find(Of T)(ByVal items As List(Of T), ByVal index As Object, ByVal nameFn As Func(Of T, String)) As T
-        If TypeOf index Is String Then
-            For Each x In items
-                If String.Equals(nameFn(x), CStr(index), StringComparison.OrdinalIgnoreCase) Then Return x
-            Next
-            Throw New ArgumentException("Item not found in this collection: " & CStr(index))
-        End If
-        Return items(CInt(index))
-    End Function
-
     Friend Function Q(ByVal name As String) As String
         Return "[" & name & "]"
     End Function
 End Module
+
+''' <summary>What TableDefs, Fields and Indexes share: an item is found by name (any case) or by place.</summary>
+Public MustInherit Class JetCollection(Of T)
+    Implements IEnumerable
+    Friend ReadOnly Items As New List(Of T)
+    Private ReadOnly NameFn As Func(Of T, String)
+
+    Friend Sub New(ByVal NameFn As Func(Of T, String))
+        Me.NameFn = NameFn
+    End Sub
+
+    Default Public ReadOnly Property Item(ByVal Index As Object) As T
+        Get
+            If TypeOf Index Is String Then
+                For Each x In Items
+                    If String.Equals(NameFn(x), CStr(Index), StringComparison.OrdinalIgnoreCase) Then Return x
+                Next
+                Throw New ArgumentException("Item not found in this collection: " & CStr(Index))
+            End If
+            Return Items(CInt(Index))
+        End Get
+    End Property
+
+    Public ReadOnly Property Count As Integer
+        Get
+            Return Items.Count
+        End Get
+    End Property
+
+    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+        Return Items.ToArray().GetEnumerator()
+    End Function
+End Class
 
 Public Class DBEngine
     Public Function OpenDatabase(ByVal Name As String, Optional ByVal Exclusive As Object = False, Optional ByVal [ReadOnly] As Object = False) As Database
@@ -155,8 +175,16 @@ Public Class Database
     End Sub
 
     Friend Function Rows(ByVal sql As String, ParamArray args() As Object) As List(Of Object())
+        Return Rows(sql, args, New List(Of String))
+    End Function
+
+    ''' <summary>Reads all the rows; names gets the column names.</summary>
+    Friend Function Rows(ByVal sql As String, ByVal args() As Object, ByVal names As List(Of String)) As List(Of Object())
         Dim result As New List(Of Object())
         Using cmd = Command(sql, args), rd = cmd.ExecuteReader()
+            For c = 0 To rd.FieldCount - 1
+                names.Add(rd.GetName(c))
+            Next
             While rd.Read()
                 Dim row(rd.FieldCount - 1) As Object
                 rd.GetValues(row)
@@ -168,11 +196,11 @@ Public Class Database
 End Class
 
 Public Class TableDefs
-    Implements IEnumerable
+    Inherits JetCollection(Of TableDef)
     Private ReadOnly Db As Database
-    Private ReadOnly Items As New List(Of TableDef)
 
     Friend Sub New(ByVal Db As Database)
+        MyBase.New(Function(t) t.Name)
         Me.Db = Db
         Refresh()
     End Sub
@@ -184,12 +212,6 @@ Public Class TableDefs
         Next
     End Sub
 
-    Default Public ReadOnly Property Item(ByVal Index As Object) As TableDef
-        Get
-            Return Find(Items, Index, Function(t) t.Name)
-        End Get
-    End Property
-
     Public Sub Append(ByVal Obj As Object)
         CType(Obj, TableDef).Create(Db)
         Items.Add(CType(Obj, TableDef))
@@ -200,10 +222,6 @@ Public Class TableDefs
         Db.Exec("DROP TABLE " & Q(t.Name))
         Items.Remove(t)
     End Sub
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return Items.ToArray().GetEnumerator()
-    End Function
 End Class
 
 Public Class TableDef
@@ -223,7 +241,7 @@ Public Class TableDef
         End Get
         Set(ByVal value As String)
             If Db IsNot Nothing Then
-                Dim idx = Indexes.Items.ToArray()
+                Dim idx = Indexes.Items
                 Db.Exec("ALTER TABLE " & Q(mName) & " RENAME TO " & Q(value))
                 mName = value
                 For Each i In idx
@@ -270,7 +288,7 @@ Public Class TableDef
     End Function
 
     Friend Function ColumnSql(ByVal f As Field) As String
-        If (f.mAttributes And FieldAttributeEnum.dbAutoIncrField) <> 0 Then Return Q(f.mName) & " INTEGER PRIMARY KEY AUTOINCREMENT"
+        If f.IsAuto Then Return Q(f.mName) & " INTEGER PRIMARY KEY AUTOINCREMENT"
         Dim word = If(f.mType = DataTypeEnum.dbText, "VARCHAR(" & f.mSize & ")", TypeWords(f.mType))
         Return Q(f.mName) & " " & word & If(f.NotNull, " NOT NULL", "")
     End Function
@@ -279,8 +297,7 @@ Public Class TableDef
     Friend Function RequireColumns(ByVal idx As Index) As Boolean
         RequireColumns = False
         For Each f In Fields.Items
-            If idx.Fields.Items.Any(Function(x) String.Equals(x.Name, f.mName, StringComparison.OrdinalIgnoreCase)) AndAlso Not f.NotNull AndAlso
-               (f.mAttributes And FieldAttributeEnum.dbAutoIncrField) = 0 Then
+            If idx.Fields.Items.Any(Function(x) String.Equals(x.Name, f.mName, StringComparison.OrdinalIgnoreCase)) AndAlso Not f.NotNull AndAlso Not f.IsAuto Then
                 f.NotNull = True
                 RequireColumns = True
             End If
@@ -334,13 +351,12 @@ Public Class Field
     Friend mName As String
     Friend mType As Short
     Friend mSize As Integer
-    Friend mAttributes As Integer
     Friend mOrdinal As Short
     Friend NotNull As Boolean
 
     ''' <summary>The appended table this field is a column of, or Nothing.</summary>
     Private Function Table() As TableDef
-        If Owner IsNot Nothing AndAlso Owner.Table IsNot Nothing AndAlso Owner.Table.Db IsNot Nothing Then Return Owner.Table
+        If Owner IsNot Nothing AndAlso Owner.Appended Then Return Owner.Table
         Return Nothing
     End Function
 
@@ -379,12 +395,11 @@ Public Class Field
     End Property
 
     Public Property Attributes As Integer
+
+    Friend ReadOnly Property IsAuto As Boolean
         Get
-            Return mAttributes
+            Return (Attributes And FieldAttributeEnum.dbAutoIncrField) <> 0
         End Get
-        Set(ByVal value As Integer)
-            mAttributes = value
-        End Set
     End Property
 
     ''' <summary>
@@ -422,31 +437,19 @@ Public Class FieldClass
 End Class
 
 Public Class Fields
-    Implements IEnumerable
+    Inherits JetCollection(Of Field)
     Friend ReadOnly Table As TableDef
     Friend ReadOnly Rs As Recordset
-    Friend ReadOnly Items As New List(Of Field)
 
     Friend Sub New(ByVal Table As TableDef, ByVal Rs As Recordset)
+        MyBase.New(Function(f) f.mName)
         Me.Table = Table
         Me.Rs = Rs
     End Sub
 
-    Private ReadOnly Property Appended As Boolean
+    Friend ReadOnly Property Appended As Boolean
         Get
             Return Table IsNot Nothing AndAlso Table.Db IsNot Nothing
-        End Get
-    End Property
-
-    Default Public ReadOnly Property Item(ByVal Index As Object) As Field
-        Get
-            Return Find(Items, Index, Function(f) f.mName)
-        End Get
-    End Property
-
-    Public ReadOnly Property Count As Integer
-        Get
-            Return Items.Count
         End Get
     End Property
 
@@ -475,7 +478,7 @@ Public Class Fields
             Dim word = CStr(r(2)).ToUpperInvariant()
             If word = "INTEGER" AndAlso CLng(r(5)) > 0 AndAlso auto Then
                 f.mType = DataTypeEnum.dbLong
-                f.mAttributes = FieldAttributeEnum.dbAutoIncrField
+                f.Attributes = FieldAttributeEnum.dbAutoIncrField
             ElseIf word.StartsWith("VARCHAR") Then
                 f.mType = DataTypeEnum.dbText
                 f.mSize = If(word.Contains("("), CInt(Val(word.Substring(word.IndexOf("("c) + 1))), 255)
@@ -487,10 +490,6 @@ Public Class Fields
             Items.Add(f)
         Next
     End Sub
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return Items.ToArray().GetEnumerator()
-    End Function
 End Class
 
 Public Class Index
@@ -519,8 +518,8 @@ Public Class Index
         End Set
     End Property
 
-    Public Function CreateField(Optional ByVal Name As Object = Nothing, Optional ByVal Type As Object = Nothing, Optional ByVal Size As Object = Nothing) As Field
-        Return New Field With {.mName = CStr(Name)}
+    Public Function CreateField(ByVal Name As String) As Field
+        Return New Field With {.mName = Name}
     End Function
 
     Friend Sub Create()
@@ -540,11 +539,11 @@ Public Class IndexClass
 End Class
 
 Public Class Indexes
-    Implements IEnumerable
+    Inherits JetCollection(Of Index)
     Private ReadOnly Table As TableDef
-    Friend ReadOnly Items As New List(Of Index)
 
     Friend Sub New(ByVal Table As TableDef)
+        MyBase.New(Function(i) i.mName)
         Me.Table = Table
     End Sub
 
@@ -559,27 +558,14 @@ Public Class Indexes
                 i.Fields.Items.Add(New Field With {.mName = CStr(c(2))})
             Next
             Dim cols = i.Fields.Items.Select(Function(x) Table.Fields(x.Name)).ToList()
-            Dim isAuto = Function(f As Field) (f.mAttributes And FieldAttributeEnum.dbAutoIncrField) <> 0
-            i.Required = cols.All(Function(f) f.NotNull OrElse isAuto(f))
-            i.Primary = i.Unique AndAlso (String.Equals(i.mName, "PrimaryKey", StringComparison.OrdinalIgnoreCase) OrElse (cols.Count = 1 AndAlso isAuto(cols(0))))
+            i.Required = cols.All(Function(f) f.NotNull OrElse f.IsAuto)
+            i.Primary = i.Unique AndAlso (String.Equals(i.mName, "PrimaryKey", StringComparison.OrdinalIgnoreCase) OrElse (cols.Count = 1 AndAlso cols(0).IsAuto))
             Items.Add(i)
         Next
         Dim sorted = Items.OrderBy(Function(i) i.mName, StringComparer.OrdinalIgnoreCase).ToList()
         Items.Clear()
         Items.AddRange(sorted)
     End Sub
-
-    Default Public ReadOnly Property Item(ByVal Index As Object) As Index
-        Get
-            Return Find(Items, Index, Function(i) i.mName)
-        End Get
-    End Property
-
-    Public ReadOnly Property Count As Integer
-        Get
-            Return Items.Count
-        End Get
-    End Property
 
     Public Sub Append(ByVal Obj As Object)
         Dim i = CType(Obj, Index)
@@ -594,17 +580,13 @@ Public Class Indexes
         If Table.Db IsNot Nothing Then i.Drop()
         Items.Remove(i)
     End Sub
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return Items.ToArray().GetEnumerator()
-    End Function
 End Class
 
 Public Class Recordset
     Private ReadOnly Db As Database
     Private ReadOnly Table As String ' Nothing when the rows can't be written back
     Private ReadOnly Names As New List(Of String)
-    Private ReadOnly Data As New List(Of Object())
+    Private ReadOnly Data As List(Of Object())
     Private Pos As Integer
     Private Buffer As Object()
     Private ReadOnly mFields As Fields
@@ -617,16 +599,7 @@ Public Class Recordset
             Table = m.Groups(1).Value
             sql = "SELECT rowid AS [~rowid], " & sql.Substring(sql.IndexOf("*"c))
         End If
-        Using cmd As New SqliteCommand(sql, Db.Conn), rd = cmd.ExecuteReader()
-            For c = 0 To rd.FieldCount - 1
-                Names.Add(rd.GetName(c))
-            Next
-            While rd.Read()
-                Dim row(rd.FieldCount - 1) As Object
-                rd.GetValues(row)
-                Data.Add(row)
-            End While
-        End Using
+        Data = Db.Rows(sql, {}, Names)
         mFields = New Fields(Nothing, Me)
         For Each n In Names.Skip(If(Table Is Nothing, 0, 1))
             mFields.Items.Add(New Field With {.mName = n, .Owner = mFields})
