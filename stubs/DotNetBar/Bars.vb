@@ -14,9 +14,7 @@ Namespace DevComponents.DotNetBar
     Public Class DockTabChangeEventArgs
         Inherits EventArgs
         Public ReadOnly NewTab As DockContainerItem
-        Public ReadOnly OldTab As DockContainerItem
-        Public Sub New(ByVal oldTab As DockContainerItem, ByVal newTab As DockContainerItem)
-            Me.OldTab = oldTab
+        Public Sub New(ByVal newTab As DockContainerItem)
             Me.NewTab = newTab
         End Sub
     End Class
@@ -180,7 +178,7 @@ Namespace DevComponents.DotNetBar
         Private Shared Sub CollectBars(ByVal c As Control, ByVal list As Bars)
             For Each child As Control In c.Controls
                 If TypeOf child Is Bar Then
-                    list.AddBar(CType(child, Bar))
+                    list.Add(CType(child, Bar))
                 Else
                     CollectBars(child, list)
                 End If
@@ -370,32 +368,17 @@ Namespace DevComponents.DotNetBar
         End Sub
     End Class
 
-    ''' <summary>A list of bars, looked up by index or by Name.</summary>
+    ''' <summary>A list of bars.</summary>
     Public Class Bars
-        Inherits CollectionBase
+        Inherits NamedCollection(Of Bar)
 
-        Friend Sub AddBar(ByVal b As Bar)
-            InnerList.Add(b)
+        Friend Sub New()
+            MyBase.New(Function(b) b.Name)
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As Bar
-            Get
-                Return CType(InnerList(index), Bar)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal name As String) As Bar
-            Get
-                For Each b As Bar In InnerList
-                    If b.Name = name Then Return b
-                Next
-                Return Nothing
-            End Get
-        End Property
-
         ''' <summary>Takes the bar off its dock site.</summary>
-        Public Sub Remove(ByVal b As Bar)
-            InnerList.Remove(b)
+        Public Overrides Sub Remove(ByVal b As Bar)
+            MyBase.Remove(b)
             If b.Parent IsNot Nothing Then b.Parent.Controls.Remove(b)
         End Sub
     End Class
@@ -632,7 +615,7 @@ Namespace DevComponents.DotNetBar
         Private Sub Tabs_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
             Dim old As DockContainerItem = mSelected
             mSelected = If(mTabs.SelectedTab Is Nothing, Nothing, TryCast(mTabs.SelectedTab.Tag, DockContainerItem))
-            If mSelected IsNot old AndAlso mSelected IsNot Nothing Then RaiseEvent DockTabChange(Me, New DockTabChangeEventArgs(old, mSelected))
+            If mSelected IsNot old AndAlso mSelected IsNot Nothing Then RaiseEvent DockTabChange(Me, New DockTabChangeEventArgs(mSelected))
         End Sub
 
         ''' <summary>The index in Items of the selected document tab.</summary>

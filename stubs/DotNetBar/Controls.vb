@@ -1,7 +1,6 @@
 ' Stand-in for the DevComponents DotNetBar UI library: its stand-alone controls (ButtonX, CheckBoxX,
 ' TextBoxX, ComboBoxEx, PanelEx, GroupPanel, ExpandablePanel, ItemPanel), each built on the Windows
 ' Forms control it stands for, so that the control's own events reach the forms.
-Imports System.ComponentModel
 
 Namespace DevComponents.DotNetBar
 
@@ -160,31 +159,13 @@ Namespace DevComponents.DotNetBar.Controls
     End Class
 
     ''' <summary>
-    ''' A combo box. Owner-drawn with no DrawItem handler, it draws its items itself: a ComboItem's
-    ''' image and text, or any other item's text.
+    ''' A combo box. Owner-drawn, it draws its items itself: a ComboItem's image and text, or any
+    ''' other item's text.
     ''' </summary>
     Public Class ComboBoxEx
         Inherits ComboBox
-        Private mDrawItem As DrawItemEventHandler
-        Public Property Style As eDotNetBarStyle
-
-        Public Shadows Custom Event DrawItem As DrawItemEventHandler
-            AddHandler(ByVal value As DrawItemEventHandler)
-                mDrawItem = CType([Delegate].Combine(mDrawItem, value), DrawItemEventHandler)
-            End AddHandler
-            RemoveHandler(ByVal value As DrawItemEventHandler)
-                mDrawItem = CType([Delegate].Remove(mDrawItem, value), DrawItemEventHandler)
-            End RemoveHandler
-            RaiseEvent(ByVal sender As Object, ByVal e As DrawItemEventArgs)
-                If mDrawItem IsNot Nothing Then mDrawItem.Invoke(sender, e)
-            End RaiseEvent
-        End Event
 
         Protected Overrides Sub OnDrawItem(ByVal e As DrawItemEventArgs)
-            If mDrawItem IsNot Nothing Then
-                RaiseEvent DrawItem(Me, e)
-                Return
-            End If
             e.DrawBackground()
             If e.Index < 0 OrElse e.Index >= Items.Count Then Return
             Dim item As Object = Items(e.Index)
@@ -195,7 +176,7 @@ Namespace DevComponents.DotNetBar.Controls
                 e.Graphics.DrawImage(ci.Image, x, e.Bounds.Top + (e.Bounds.Height - h) \ 2, ci.Image.Width, h)
                 x += ci.Image.Width + 3
             End If
-            Dim fore As Color = If((e.State And DrawItemState.Selected) <> 0, SystemColors.HighlightText, If(ci IsNot Nothing AndAlso Not ci.ForeColor.IsEmpty, ci.ForeColor, ForeColor))
+            Dim fore As Color = If((e.State And DrawItemState.Selected) <> 0, SystemColors.HighlightText, ForeColor)
             TextRenderer.DrawText(e.Graphics, GetItemText(item), Font, New Rectangle(x, e.Bounds.Top, e.Bounds.Right - x, e.Bounds.Height), fore, TextFormatFlags.VerticalCenter Or TextFormatFlags.Left Or TextFormatFlags.NoPrefix)
             e.DrawFocusRectangle()
         End Sub
@@ -203,26 +184,9 @@ Namespace DevComponents.DotNetBar.Controls
 
     ''' <summary>A panel with a title line (Text) and a style background.</summary>
     Public Class GroupPanel
-        Inherits Panel
+        Inherits StyledPanel
         Public ReadOnly Property Style As New ElementStyle
-        Public Property CanvasColor As Color
-        Public Property ColorSchemeStyle As eDotNetBarStyle
         Public Property DrawTitleBox As Boolean = True
-
-        Public Sub New()
-            SetStyle(ControlStyles.ResizeRedraw Or ControlStyles.OptimizedDoubleBuffer, True)
-        End Sub
-
-        <Browsable(True), EditorBrowsable(EditorBrowsableState.Always)>
-        Public Overrides Property Text As String
-            Get
-                Return MyBase.Text
-            End Get
-            Set(ByVal value As String)
-                MyBase.Text = value
-                Invalidate()
-            End Set
-        End Property
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             Dim inner As Rectangle = StylePainter.PaintElementStyle(e.Graphics, ClientRectangle, Style, BackColor)
@@ -240,28 +204,27 @@ End Namespace
 
 Namespace DevComponents.DotNetBar
 
-    ''' <summary>A panel painted from its Style that shows its Text.</summary>
-    Public Class PanelEx
+    ''' <summary>The base of GroupPanel and PanelEx: a panel that paints its style and repaints when resized or its Text changes.</summary>
+    Public MustInherit Class StyledPanel
         Inherits Panel
-        Public ReadOnly Property Style As New ItemStyle
-        Public ReadOnly Property ColorScheme As New ColorScheme
         Public Property CanvasColor As Color
         Public Property ColorSchemeStyle As eDotNetBarStyle
 
-        Public Sub New()
+        Protected Sub New()
             SetStyle(ControlStyles.ResizeRedraw Or ControlStyles.OptimizedDoubleBuffer, True)
         End Sub
 
-        <Browsable(True), EditorBrowsable(EditorBrowsableState.Always)>
-        Public Overrides Property Text As String
-            Get
-                Return MyBase.Text
-            End Get
-            Set(ByVal value As String)
-                MyBase.Text = value
-                Invalidate()
-            End Set
-        End Property
+        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+            MyBase.OnTextChanged(e)
+            Invalidate()
+        End Sub
+    End Class
+
+    ''' <summary>A panel painted from its Style that shows its Text.</summary>
+    Public Class PanelEx
+        Inherits StyledPanel
+        Public ReadOnly Property Style As New ItemStyle
+        Public ReadOnly Property ColorScheme As New ColorScheme
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             StylePainter.PaintItemStyle(e.Graphics, ClientRectangle, Style, BackColor, Text, Font, ForeColor)
@@ -348,7 +311,7 @@ Namespace DevComponents.DotNetBar
                 Else
                     mExpandedBounds = Bounds
                     mExpanded = False
-                    If (CollapseDirection = eCollapseDirection.LeftToRight OrElse CollapseDirection = eCollapseDirection.RightToLeft) AndAlso Dock <> DockStyle.Top AndAlso Dock <> DockStyle.Bottom Then
+                    If CollapseDirection = eCollapseDirection.LeftToRight AndAlso Dock <> DockStyle.Top AndAlso Dock <> DockStyle.Bottom Then
                         Width = TitleHeight
                     Else
                         Height = TitleHeight
@@ -412,7 +375,7 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
-        Public Sub RecalcLayout()
+        Private Sub RecalcLayout()
             mStrip.BackColor = If(BackgroundStyle.BackColor.IsEmpty, BackColor, BackgroundStyle.BackColor)
             mStrip.Font = Font
             ItemViews.Fill(mStrip.Items, mItems, False)

@@ -34,15 +34,12 @@ Namespace DevComponents.DotNetBar
     End Enum
 
     Public Enum eCornerType
-        Inherit
-        Square
         Rounded
     End Enum
 
     Public Enum eStyleTextAlignment
         Near
         Center
-        Far
     End Enum
 
     Public Enum eCheckBoxStyle
@@ -53,16 +50,10 @@ Namespace DevComponents.DotNetBar
     Public Enum eCollapseDirection
         BottomToTop
         LeftToRight
-        RightToLeft
-        TopToBottom
     End Enum
 
     Public Enum eDockSide
-        None
-        Left
-        Right
         Top
-        Bottom
         Document
     End Enum
 
@@ -76,23 +67,18 @@ Namespace DevComponents.DotNetBar
     End Enum
 
     Public Enum eHotTrackingStyle
-        [Default]
-        None
         Image
     End Enum
 
     Public Enum eButtonColor
-        [Default]
         OrangeWithBackground
     End Enum
 
     Public Enum eGrabHandleStyle
-        None
         Office2003
     End Enum
 
     Public Enum eTabLayoutType
-        FitContainer
         FixedWithNavigationBox
     End Enum
 
@@ -100,12 +86,10 @@ Namespace DevComponents.DotNetBar
         Top
         Bottom
         Left
-        Right
     End Enum
 
     Public Enum eItemAlignment
         Near
-        Center
         Far
     End Enum
 
@@ -113,7 +97,6 @@ Namespace DevComponents.DotNetBar
         Toolbar
         MenuBar
         StatusBar
-        DockWindow
     End Enum
 
     Public Enum eOrientation
@@ -124,19 +107,14 @@ Namespace DevComponents.DotNetBar
     Public Enum eImagePosition
         Left
         Right
-        Top
-        Bottom
     End Enum
 
     Public Enum eHorizontalItemsAlignment
-        Left
         Center
-        Right
     End Enum
 
     ''' <summary>Shortcut keys; each value is the Windows Forms key combination it stands for.</summary>
     Public Enum eShortcut
-        None = 0
         F1 = Keys.F1
         F5 = Keys.F5
         F11 = Keys.F11

@@ -6,35 +6,58 @@ Imports System.ComponentModel
 
 Namespace DevComponents.DotNetBar
 
-    ''' <summary>An ordered list of items, looked up by index or by Name.</summary>
-    Public Class SubItemsCollection
+    ''' <summary>A list of items, bars or tabs, looked up by index or by Name.</summary>
+    Public MustInherit Class NamedCollection(Of T As Class)
         Inherits CollectionBase
-        Friend ReadOnly Owner As BaseItem
-        Friend Changed As Action
-        Private mBatch As Boolean
+        Private ReadOnly mName As Func(Of T, String)
 
-        Public Sub New(ByVal owner As BaseItem)
-            Me.Owner = owner
+        Protected Sub New(ByVal name As Func(Of T, String))
+            mName = name
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As BaseItem
+        Default Public ReadOnly Property Item(ByVal index As Integer) As T
             Get
-                Return CType(List(index), BaseItem)
+                Return CType(List(index), T)
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(ByVal name As String) As BaseItem
+        Default Public ReadOnly Property Item(ByVal name As String) As T
             Get
-                For Each i As BaseItem In List
-                    If i.Name = name Then Return i
+                For Each x As T In List
+                    If mName(x) = name Then Return x
                 Next
                 Return Nothing
             End Get
         End Property
 
-        Public Function Add(ByVal item As BaseItem) As Integer
-            Return List.Add(item)
+        Public Function Add(ByVal x As T) As Integer
+            Return List.Add(x)
         End Function
+
+        Public Overridable Sub Remove(ByVal x As T)
+            If List.Contains(x) Then List.Remove(x)
+        End Sub
+
+        Public Function Contains(ByVal x As T) As Boolean
+            Return List.Contains(x)
+        End Function
+
+        Public Function IndexOf(ByVal x As T) As Integer
+            Return List.IndexOf(x)
+        End Function
+    End Class
+
+    ''' <summary>An ordered list of items.</summary>
+    Public Class SubItemsCollection
+        Inherits NamedCollection(Of BaseItem)
+        Friend ReadOnly Owner As BaseItem
+        Friend Changed As Action
+        Private mBatch As Boolean
+
+        Public Sub New(ByVal owner As BaseItem)
+            MyBase.New(Function(i) i.Name)
+            Me.Owner = owner
+        End Sub
 
         Public Sub AddRange(ByVal items() As BaseItem)
             mBatch = True
@@ -48,29 +71,9 @@ Namespace DevComponents.DotNetBar
             OnChanged()
         End Sub
 
-        Public Sub Insert(ByVal index As Integer, ByVal item As BaseItem)
-            List.Insert(index, item)
-        End Sub
-
-        Public Overloads Sub Remove(ByVal item As BaseItem)
-            If List.Contains(item) Then List.Remove(item)
-        End Sub
-
         Public Overloads Sub Remove(ByVal index As Integer)
             List.RemoveAt(index)
         End Sub
-
-        Public Function Contains(ByVal item As BaseItem) As Boolean
-            Return List.Contains(item)
-        End Function
-
-        Public Function Contains(ByVal name As String) As Boolean
-            Return Item(name) IsNot Nothing
-        End Function
-
-        Public Function IndexOf(ByVal item As BaseItem) As Integer
-            Return List.IndexOf(item)
-        End Function
 
         Protected Overridable Sub Attach(ByVal item As BaseItem)
             If Owner IsNot Nothing Then item.mParent = Owner
@@ -135,7 +138,6 @@ Namespace DevComponents.DotNetBar
         Public Property BeginGroup As Boolean
         Public Property Tag As Object
         Public Property ItemAlignment As eItemAlignment
-        Public Property Style As eDotNetBarStyle
         Public Event Click As EventHandler
 
         Public Sub New()
@@ -145,12 +147,6 @@ Namespace DevComponents.DotNetBar
         Public ReadOnly Property SubItems As SubItemsCollection
             Get
                 Return mSubItems
-            End Get
-        End Property
-
-        Public ReadOnly Property Parent As BaseItem
-            Get
-                Return mParent
             End Get
         End Property
 
@@ -227,7 +223,7 @@ Namespace DevComponents.DotNetBar
         Protected Overridable Sub CopyToItem(ByVal c As BaseItem)
             c.Name = Name : c.GlobalName = GlobalName : c.GlobalItem = GlobalItem : c.Category = Category
             c.Description = Description : c.BeginGroup = BeginGroup : c.Tag = Tag : c.ItemAlignment = ItemAlignment
-            c.mText = mText : c.mTooltip = mTooltip : c.mVisible = mVisible : c.mEnabled = mEnabled : c.Style = Style
+            c.mText = mText : c.mTooltip = mTooltip : c.mVisible = mVisible : c.mEnabled = mEnabled
         End Sub
 
         ''' <summary>The manager the item belongs to, found through its parents and its bar.</summary>
@@ -254,14 +250,12 @@ Namespace DevComponents.DotNetBar
             End Get
         End Property
 
-        Friend ReadOnly Property ImageList As ImageList
-            Get
-                Dim b As Bar = ContainerBar
-                If b IsNot Nothing AndAlso b.Images IsNot Nothing Then Return b.Images
-                Dim m As DotNetBarManager = Manager
-                Return If(m Is Nothing, Nothing, m.Images)
-            End Get
-        End Property
+        ''' <summary>The image at that index of the bar's image list, else of the manager's; Nothing if there is none.</summary>
+        Friend Function ImageAt(ByVal index As Integer) As Image
+            Dim b As Bar = ContainerBar, m As DotNetBarManager = Manager
+            Dim il As ImageList = If(b IsNot Nothing AndAlso b.Images IsNot Nothing, b.Images, If(m Is Nothing, Nothing, m.Images))
+            Return If(il IsNot Nothing AndAlso index >= 0 AndAlso index < il.Images.Count, il.Images(index), Nothing)
+        End Function
 
         ''' <summary>Gives the same value to the other global items of the same GlobalName.</summary>
         Protected Sub ForGlobal(ByVal setter As Action(Of BaseItem))
@@ -325,7 +319,6 @@ Namespace DevComponents.DotNetBar
         Inherits BaseItem
         Private mChecked As Boolean
         Private mImageIndex As Integer = -1
-        Private mImage As Image
         Public ReadOnly Property Shortcuts As New List(Of eShortcut)
         Public Property OptionGroup As String = ""
         Public Property ImagePaddingHorizontal As Integer
@@ -369,29 +362,12 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
-        Public Property Image As Image
-            Get
-                Return mImage
-            End Get
-            Set(ByVal value As Image)
-                mImage = value
-                RefreshViews()
-            End Set
-        End Property
-
         Protected Overrides Sub CopyToItem(ByVal c As BaseItem)
             MyBase.CopyToItem(c)
             Dim b As ButtonItem = CType(c, ButtonItem)
-            b.mChecked = mChecked : b.mImageIndex = mImageIndex : b.mImage = mImage : b.OptionGroup = OptionGroup
+            b.mChecked = mChecked : b.mImageIndex = mImageIndex : b.OptionGroup = OptionGroup
             b.ImagePosition = ImagePosition : b.FontBold = FontBold : b.ForeColor = ForeColor : b.Shortcuts.AddRange(Shortcuts)
         End Sub
-
-        Friend Function ShownImage() As Image
-            If mImage IsNot Nothing Then Return mImage
-            Dim il As ImageList = ImageList
-            If il IsNot Nothing AndAlso mImageIndex >= 0 AndAlso mImageIndex < il.Images.Count Then Return il.Images(mImageIndex)
-            Return Nothing
-        End Function
 
         Friend Overrides Function CreateView(ByVal inMenu As Boolean) As ToolStripItem
             Dim v As ToolStripItem
@@ -446,7 +422,7 @@ Namespace DevComponents.DotNetBar
 
         Friend Overrides Sub UpdateView(ByVal v As ToolStripItem)
             MyBase.UpdateView(v)
-            Dim img As Image = ShownImage()
+            Dim img As Image = ImageAt(mImageIndex)
             v.Image = img
             If FontBold AndAlso Not v.Font.Bold Then v.Font = New Font(v.Font, FontStyle.Bold)
             If Not ForeColor.IsEmpty Then v.ForeColor = ForeColor
@@ -651,8 +627,7 @@ Namespace DevComponents.DotNetBar
 
         Friend Overrides Sub UpdateView(ByVal v As ToolStripItem)
             MyBase.UpdateView(v)
-            Dim il As ImageList = ImageList
-            v.Image = If(il IsNot Nothing AndAlso mImageIndex >= 0 AndAlso mImageIndex < il.Images.Count, il.Images(mImageIndex), Nothing)
+            v.Image = ImageAt(mImageIndex)
             v.Padding = New Padding(PaddingLeft, 0, 0, 0)
             If mWidth > 0 Then
                 v.AutoSize = False

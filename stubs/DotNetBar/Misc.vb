@@ -14,18 +14,14 @@ Namespace DevComponents.DotNetBar.Rendering
         Public ReadOnly Property CheckBoxItem As New CheckBoxItemColorTable
     End Class
 
-    Public Class BaseRenderer
-    End Class
-
     Public Class Office2007Renderer
-        Inherits BaseRenderer
         Public ReadOnly Property ColorTable As New Office2007ColorTable
     End Class
 
     Public NotInheritable Class GlobalManager
         Private Sub New()
         End Sub
-        Public Shared Property Renderer As BaseRenderer = New Office2007Renderer()
+        Public Shared Property Renderer As New Office2007Renderer()
     End Class
 
 End Namespace
@@ -37,7 +33,6 @@ Namespace DevComponents.Editors
         Public Property Text As String = ""
         Public Property Image As Image
         Public Property Tag As Object
-        Public Property ForeColor As Color = Color.Empty
 
         Public Overrides Function ToString() As String
             Return Text

@@ -25,7 +25,7 @@ Namespace DevComponents.DotNetBar
         Public Property BorderWidth As Integer = 1
         Public Property BorderSide As eBorderSide = eBorderSide.All
         Public Property GradientAngle As Integer = 90
-        Public Property CornerType As eCornerType = eCornerType.Square
+        Public Property CornerType As eCornerType
         Public Property CornerDiameter As Integer
         Public Property WordWrap As Boolean
     End Class
@@ -47,7 +47,7 @@ Namespace DevComponents.DotNetBar
         Public Property BorderRightWidth As Integer = 1
         Public Property BorderColor As Color = Color.Empty
         Public Property BorderColorSchemePart As eColorSchemePart = eColorSchemePart.None
-        Public Property CornerType As eCornerType = eCornerType.Square
+        Public Property CornerType As eCornerType
         Public Property CornerDiameter As Integer
         Public Property TextAlignment As eStyleTextAlignment = eStyleTextAlignment.Near
         Public Property TextLineAlignment As eStyleTextAlignment = eStyleTextAlignment.Center
@@ -120,7 +120,7 @@ Namespace DevComponents.DotNetBar
         End Sub
 
         Private Function ToAlign(ByVal a As eStyleTextAlignment) As StringAlignment
-            Return If(a = eStyleTextAlignment.Center, StringAlignment.Center, If(a = eStyleTextAlignment.Far, StringAlignment.Far, StringAlignment.Near))
+            Return If(a = eStyleTextAlignment.Center, StringAlignment.Center, StringAlignment.Near)
         End Function
 
         Public Function BackOf(ByVal s As ElementStyle, ByVal fallback As Color) As Color

@@ -5,24 +5,21 @@ Imports System.ComponentModel
 
 Namespace DevComponents.DotNetBar
 
-    Public Class TabStripTabChangingEventArgs
+    Public Class TabStripTabChangedEventArgs
         Inherits EventArgs
-        Public ReadOnly OldTab As TabItem
         Public ReadOnly NewTab As TabItem
-        Public Property Cancel As Boolean
-        Public Sub New(ByVal oldTab As TabItem, ByVal newTab As TabItem)
-            Me.OldTab = oldTab
+        Public Sub New(ByVal newTab As TabItem)
             Me.NewTab = newTab
         End Sub
     End Class
 
-    Public Class TabStripTabChangedEventArgs
-        Inherits EventArgs
+    Public Class TabStripTabChangingEventArgs
+        Inherits TabStripTabChangedEventArgs
         Public ReadOnly OldTab As TabItem
-        Public ReadOnly NewTab As TabItem
+        Public Property Cancel As Boolean
         Public Sub New(ByVal oldTab As TabItem, ByVal newTab As TabItem)
+            MyBase.New(newTab)
             Me.OldTab = oldTab
-            Me.NewTab = newTab
         End Sub
     End Class
 
@@ -47,7 +44,6 @@ Namespace DevComponents.DotNetBar
         Public Property AttachedControl As Control
         Public Property CloseButtonVisible As Boolean = True
         Friend Bounds As Rectangle
-        Public Event Click As EventHandler
         Public Event MouseUp As MouseEventHandler
         Public Event MouseEnter As EventHandler
         Public Event MouseLeave As EventHandler
@@ -101,9 +97,6 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
-        Friend Sub OnClick()
-            RaiseEvent Click(Me, EventArgs.Empty)
-        End Sub
         Friend Sub OnMouseUp(ByVal e As MouseEventArgs)
             RaiseEvent MouseUp(Me, e)
         End Sub
@@ -115,45 +108,15 @@ Namespace DevComponents.DotNetBar
         End Sub
     End Class
 
-    ''' <summary>The tabs of a TabControl, looked up by index or by Name.</summary>
+    ''' <summary>The tabs of a TabControl.</summary>
     Public Class TabsCollection
-        Inherits CollectionBase
+        Inherits NamedCollection(Of TabItem)
         Private ReadOnly mOwner As TabControl
 
         Friend Sub New(ByVal owner As TabControl)
+            MyBase.New(Function(t) t.Name)
             mOwner = owner
         End Sub
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As TabItem
-            Get
-                Return CType(List(index), TabItem)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal name As String) As TabItem
-            Get
-                For Each t As TabItem In List
-                    If t.Name = name Then Return t
-                Next
-                Return Nothing
-            End Get
-        End Property
-
-        Public Function Add(ByVal tab As TabItem) As Integer
-            Return List.Add(tab)
-        End Function
-
-        Public Sub Remove(ByVal tab As TabItem)
-            If List.Contains(tab) Then List.Remove(tab)
-        End Sub
-
-        Public Function Contains(ByVal tab As TabItem) As Boolean
-            Return List.Contains(tab)
-        End Function
-
-        Public Function IndexOf(ByVal tab As TabItem) As Integer
-            Return List.IndexOf(tab)
-        End Function
 
         Protected Overrides Sub OnInsertComplete(ByVal index As Integer, ByVal value As Object)
             mOwner.OnTabAdded(CType(value, TabItem))
@@ -186,7 +149,7 @@ Namespace DevComponents.DotNetBar
 
         Private ReadOnly Property Vertical As Boolean
             Get
-                Return Owner.TabAlignment = eTabStripAlignment.Left OrElse Owner.TabAlignment = eTabStripAlignment.Right
+                Return Owner.TabAlignment = eTabStripAlignment.Left
             End Get
         End Property
 
@@ -281,7 +244,6 @@ Namespace DevComponents.DotNetBar
                 Return
             End If
             Owner.SelectedTab = t
-            t.OnClick()
         End Sub
 
         Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
@@ -324,7 +286,6 @@ Namespace DevComponents.DotNetBar
         Public Property CloseButtonOnTabsVisible As Boolean
         Public Property SelectedTabFont As Font
         Public Property TabLayoutType As eTabLayoutType
-        Public Property Style As eDotNetBarStyle
         Public Event SelectedTabChanging As TabStripTabChangingEventHandler
         Public Event SelectedTabChanged As TabStripTabChangedEventHandler
         Public Event TabItemClose As TabStripActionEventHandler
@@ -381,7 +342,7 @@ Namespace DevComponents.DotNetBar
 
         Private Sub PlaceStrip()
             If mStrip Is Nothing Then Return
-            mStrip.Dock = CType(Choose(mAlignment + 1, DockStyle.Top, DockStyle.Bottom, DockStyle.Left, DockStyle.Right), DockStyle)
+            mStrip.Dock = CType(Choose(mAlignment + 1, DockStyle.Top, DockStyle.Bottom, DockStyle.Left), DockStyle)
             If mAlignment >= eTabStripAlignment.Left Then mStrip.Width = mStrip.Thickness() Else mStrip.Height = mStrip.Thickness()
             mStrip.Invalidate()
         End Sub
@@ -414,7 +375,7 @@ Namespace DevComponents.DotNetBar
                 End If
                 mSelected = value
                 ShowSelected()
-                If Not mInit Then RaiseEvent SelectedTabChanged(Me, New TabStripTabChangedEventArgs(old, value))
+                If Not mInit Then RaiseEvent SelectedTabChanged(Me, New TabStripTabChangedEventArgs(value))
             End Set
         End Property
 
