@@ -510,7 +510,7 @@ Partial Public Class Form1
             ' list.
             p = lst.PointToClient(New Point(e.X, e.Y))
             index = lst.IndexFromPoint(p)
-            If index = -1 Then
+            If index = -1 Or index >= lst.Items.Count Then
                 ' A drop outside every item first appends a copy of the selected field. Remove
                 ' then takes the first occurrence, which is the original, so the field ends up
                 ' last.
@@ -551,7 +551,10 @@ Partial Public Class Form1
 
         If DropLine.IsDrawn Then
             g = lst.CreateGraphics
-            g.DrawLine(New Pen(lst.BackColor), DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+            Using ErasePen As New Pen(lst.BackColor)
+                g.DrawLine(ErasePen, DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+            End Using
+            g.Dispose()
             DropLine.IsDrawn = False
         End If
     End Sub
@@ -583,7 +586,9 @@ Partial Public Class Form1
             g = lst.CreateGraphics
             DragIndex = itm
             If DropLine.IsDrawn Then
-                g.DrawLine(New Pen(lst.BackColor), DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+                Using ErasePen As New Pen(lst.BackColor)
+                    g.DrawLine(ErasePen, DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+                End Using
             End If
             ' The slot past the end draws the line under the last item. With 5 items, slot 5 uses
             ' the bottom edge of item 4.
@@ -601,7 +606,8 @@ Partial Public Class Form1
                 DropLine.X2 = rect.X + rect.Width
                 DropLine.Y2 = rect.Y
             End If
-            g.DrawLine(New Pen(Color.Red), DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+            g.DrawLine(Pens.Red, DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+            g.Dispose()
             DropLine.IsDrawn = True
         End If
     End Sub
@@ -622,7 +628,9 @@ Partial Public Class Form1
                 ForeColor = Color.Black
             End If
             e.DrawBackground()
-            e.Graphics.DrawString(lst.Items(e.Index).ToString, e.Font, New SolidBrush(ForeColor), 2, e.Bounds.Y + 2)
+            Using TextBrush As New SolidBrush(ForeColor)
+                e.Graphics.DrawString(lst.Items(e.Index).ToString, e.Font, TextBrush, 2, e.Bounds.Y + 2)
+            End Using
             e.DrawFocusRectangle()
         Catch ex As Exception
             HandleError(True, ex, "", "lst_DrawItem")
@@ -711,7 +719,7 @@ Partial Public Class Form1
                     If cboDataType.SelectedIndex = AutoNumberComboIndex And HasAutoNumberField Then
                         MsgBox("You cannot have more than one AutoNumber field!")
                         For index = 0 To cboDataType.Items.Count - 1
-                            If CType(cboDataType.Items(cboDataType.SelectedIndex), DATA_TYPE_ITEM).FieldType = CInt(cboDataType.Tag) Then
+                            If index <> AutoNumberComboIndex AndAlso CType(cboDataType.Items(index), DATA_TYPE_ITEM).FieldType = CInt(cboDataType.Tag) Then
                                 cboDataType.SelectedIndex = index
                             End If
                         Next
@@ -1000,15 +1008,22 @@ Partial Public Class Form1
                 End If
             Catch ex As Exception
                 HandleError(True, ex, "", "btnDeleteField_Click, Deleting Lookup records")
+            Finally
+                If Not LkUdb Is Nothing Then
+                    LkUdb.Close()
+                    LkUdb = Nothing
+                End If
             End Try
 
             Try
                 Dim ThisIndex As DAO.Index
                 Dim ThisField As DAO.Field
+                Dim IndexNo As Integer
 
                 ' Every index that contains the field is dropped before the field itself is
                 ' deleted. Jet will not delete a field that an index still uses.
-                For Each ThisIndex In ThisTable.Indexes
+                For IndexNo = ThisTable.Indexes.Count - 1 To 0 Step -1
+                    ThisIndex = ThisTable.Indexes(IndexNo)
                     For Each ThisField In ThisIndex.Fields
                         If LCase(ThisField.Name) = LCase(FieldToDelete) Then
                             ThisTable.Indexes.Delete(ThisIndex.Name)
