@@ -729,6 +729,7 @@ Module Module1
         Dim NewField As Field
         Dim useIndex As Boolean = False
         Dim arrIndexes(-1) As Index
+        Dim delNames(-1) As String
 
         ' An empty array (upper bound -1) is returned when no database is open or no index uses
         ' the field.
@@ -737,7 +738,7 @@ Module Module1
 
         For Each tmpIndx In CurDb.TableDefs(CurTableName).Indexes
             useIndex = False
-            ' Every index that names the old field is removed from the table as it is collected.
+            ' Every index that names the old field is removed from the table once all are collected.
             ' The returned descriptions are the only record of them, so the caller must append
             ' them again after the rename.
             For Each TmpField In tmpIndx.Fields
@@ -774,8 +775,12 @@ Module Module1
                     End If
                     arrIndexes(AryCount).Fields.append(NewField)
                 Next
-                CurDb.TableDefs(CurTableName).Indexes.Delete(tmpIndx.Name)
+                ReDim Preserve delNames(AryCount)
+                delNames(AryCount) = tmpIndx.Name
             End If
+        Next
+        For Each delName As String In delNames
+            CurDb.TableDefs(CurTableName).Indexes.Delete(delName)
         Next
 
         Return arrIndexes
@@ -788,12 +793,12 @@ Module Module1
     ''' field.
     ''' </summary>
     Public Function LookupCanHandleNewProperties(ByVal FieldName As String, ByVal WhatChanged As Integer, ByVal OldType As DataTypeEnum, ByVal NewType As DataTypeEnum, ByVal OldSize As Integer, ByVal NewSize As Integer) As Boolean
-        Dim tmpDb As Database
+        Dim tmpDb As Database = Nothing
         Dim LookupCheck As Boolean
         Dim ErrorMsg As String
         Dim tmpValue As String
         Dim lengthBad, dateBad, numericBad As Boolean
-        Dim checkRs As Recordset
+        Dim checkRs As Recordset = Nothing
         Dim LookupName As String
         Dim tmpStr As String
 
@@ -908,8 +913,11 @@ Module Module1
                             checkRs.MoveNext()
                         End While
                     End If
-                    tmpDb.Close()
+                    checkRs.Close()
+                    checkRs = Nothing
                 End If
+                tmpDb.Close()
+                tmpDb = Nothing
             End If
 
             DebugOutput("Finished LookupCanHandleNewProperties")
@@ -919,6 +927,9 @@ Module Module1
         Catch ex As Exception
             HandleError(True, ex, , "LookupCanHandleNewProperties")
             Return False
+        Finally
+            If checkRs IsNot Nothing Then checkRs.Close()
+            If tmpDb IsNot Nothing Then tmpDb.Close()
         End Try
     End Function
 
@@ -966,6 +977,7 @@ Module Module1
                                 Next
                                 idx.Primary = .Indexes.Item(x).Primary
                                 idx.Required = .Indexes.Item(x).Required
+                                idx.Unique = .Indexes.Item(x).Unique
                                 .Indexes.Append(idx)
                                 ReDim Preserve TmpIdxList(UBound(TmpIdxList) + 1)
                                 TmpIdxList(UBound(TmpIdxList)) = "OldIndex" & x
@@ -1149,6 +1161,8 @@ Module Module1
                 End Select
 
             End If
+            tmpRs.Close()
+            tmpRs = Nothing
 
         Catch ex As Exception
             HandleError(True, ex, , "FixViewMapForField")
@@ -1180,6 +1194,8 @@ Module Module1
                 tmpRs.Update()
 
             End If
+            tmpRs.Close()
+            tmpRs = Nothing
 
         Catch ex As Exception
             HandleError(True, ex, , "FixViewMapForTable")
