@@ -597,9 +597,11 @@ Public Class PictureClass
                             'Returns a bitmap object and new buffer that contains the bitmap data
                             memStream = New MemoryStream(buffer.Length)
                             Dim bWriter As New BinaryWriter(memStream)
-                            memStream.Seek(0, SeekOrigin.Begin)
                             bWriter.Write(buffer)
-                            outBitmap = Image.FromStream(memStream)
+                            memStream.Seek(0, SeekOrigin.Begin)
+                            Using srcImage As Image = Image.FromStream(memStream)
+                                outBitmap = New Bitmap(srcImage)
+                            End Using
                             bWriter.Close()
                             memStream.Close()
                             Return outBitmap
