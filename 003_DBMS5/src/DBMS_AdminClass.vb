@@ -408,6 +408,7 @@ Public Class DBMS_AdminClass
         Dim rIndex As Integer
 
         rIndex = e.ColumnIndex
+        If e.RowIndex < 0 AndAlso rIndex <> mDataGrid.Columns("Refine").Index Then Exit Sub
 
         Select Case rIndex
             Case mDataGrid.Columns("HasLookup").Index
