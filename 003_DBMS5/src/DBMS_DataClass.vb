@@ -553,6 +553,8 @@ Public Class DBMS_DataClass
                                                     For iCnt = 0 To dRowArray.Length - 1
                                                         If dRowArray(iCnt).Item("UNIQUE") = False Then
                                                             If LCase(dRowArray(iCnt).Item("INDEX_NAME")) = LCase(AutoNumberField) Then
+                                                                Dim cmdDrop As New OleDbCommand("DROP INDEX [" & CStr(dRowArray(iCnt).Item("INDEX_NAME")) & "] ON [" & TableName & "]", mConnection)
+                                                                cmdDrop.ExecuteNonQuery()
                                                                 dRowArray(iCnt).Delete()
                                                             End If
                                                         End If
@@ -905,11 +907,14 @@ Public Class DBMS_DataClass
                 mTabularTable = db.OpenTable("TabularView", True, False)
                 If mTabularTable IsNot Nothing Then
                     mTabularTableInfo = CType(mTabularTable.ExtendedProperties("TableInfo"), DATA_TABLE_INFO)
-                    mSettingsTableIsOpen = True
-                    Return True
+                    If mTabularTableInfo IsNot Nothing Then
+                        mSettingsTableIsOpen = True
+                        Return True
+                    End If
                 End If
             End If
 
+            If db.Connection IsNot Nothing Then db.Close()
             Return False
         End Function
     End Class
