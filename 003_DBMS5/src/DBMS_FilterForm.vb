@@ -272,11 +272,9 @@ Public Class DBMS_FilterForm
         End Select
         Select Case Me.LastFldType
             Case DBMS_DataClass.GEN_DATA_TYPE.DT_TEXT
-                ' Looks for "Like" only from the 8th-last character on, which catches a trailing "
-                ' Like" before the value. For example, "[Name] Like" has length 11, so the search
-                ' starts at 4. Math.Max keeps the start at 1 or more, which InStr requires. When
-                ' found, the text is wrapped in % wildcards.
-                If InStr(Math.Max(1, Me.txtFormula.Text.Length - 7), Me.txtFormula.Text, "Like", CompareMethod.Text) <> 0 Then
+                ' Checks whether the formula ends with the "Like" operator, which comes right before
+                ' the value. When it does, the text is wrapped in % wildcards.
+                If Me.txtFormula.Text.EndsWith("Like", StringComparison.OrdinalIgnoreCase) Then
                     ' Single quotes are doubled so an apostrophe in the value stays inside the
                     ' string literal.
                     ValueSyntax = "'%" & txtValue.Text.Replace("'", "''") & "%'"
@@ -299,15 +297,16 @@ Public Class DBMS_FilterForm
                     MsgBox("Value must be a date!", MsgBoxStyle.Exclamation, "Filter Builder")
                     Exit Sub
                 Else
-                    ' The date is kept as typed; IsDate only confirms it can be read as a date.
-                    ValueSyntax = "#" & txtValue.Text & "#"
+                    ' The date is read in the current culture and written month-first in the
+                    ' invariant format.
+                    ValueSyntax = "#" & CDate(txtValue.Text).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#"
                 End If
             Case DBMS_DataClass.GEN_DATA_TYPE.DT_NUMERIC
                 If Not IsNumeric(txtValue.Text) Then
                     MsgBox("Value must be numeric!", MsgBoxStyle.Exclamation, "Filter Builder")
                     Exit Sub
                 Else
-                    ValueSyntax = txtValue.Text
+                    ValueSyntax = CDbl(txtValue.Text).ToString(System.Globalization.CultureInfo.InvariantCulture)
                 End If
         End Select
         ' The formula is known to be non-empty here, so reading its last character is within
@@ -334,9 +333,11 @@ Public Class DBMS_FilterForm
             End If
             Dim tempFunc As String = CType(Me.cboFunction.Items(Me.cboFunction.SelectedIndex), String)
             If tempFunc <> "" Then
-                ' Drops the last character so the function is left open for its argument, e.g.
+                ' Drops a closing ")" so the function is left open for its argument, e.g.
                 ' "ABS()" becomes "ABS(".
-                tempFunc = tempFunc.Substring(0, tempFunc.Length - 1)
+                If tempFunc.EndsWith(")") Then
+                    tempFunc = tempFunc.Substring(0, tempFunc.Length - 1)
+                End If
                 Me.txtFormula.Text = Me.txtFormula.Text & tempFunc
                 Me.LastEntry = Entry_Type.Func
             End If
