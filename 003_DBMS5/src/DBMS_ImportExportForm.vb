@@ -136,7 +136,9 @@ Public Class DBMS_ImportExportForm
 
     Private Sub lstSelected_DragLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstSelected.DragLeave
         If DropLine.IsDrawn Then
-            lstSelected.CreateGraphics.DrawLine(New Pen(lstSelected.BackColor), DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+            Using g As Graphics = lstSelected.CreateGraphics, ErasePen As New Pen(lstSelected.BackColor)
+                g.DrawLine(ErasePen, DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+            End Using
             DropLine.IsDrawn = False
         End If
     End Sub
@@ -173,12 +175,14 @@ Public Class DBMS_ImportExportForm
 
         End If
 
-        If nDragIndex <> DragIndex Then
+        If nDragIndex <> DragIndex AndAlso lstSelected.Items.Count > 0 Then
             LineGraphic = lstSelected.CreateGraphics
 
             DragIndex = nDragIndex
             If DropLine.IsDrawn Then
-                LineGraphic.DrawLine(New Pen(lstSelected.BackColor), DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+                Using ErasePen As New Pen(lstSelected.BackColor)
+                    LineGraphic.DrawLine(ErasePen, DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+                End Using
             End If
 
             ' Past the end, the marker sits under the last item; otherwise it sits on the top edge
@@ -198,8 +202,11 @@ Public Class DBMS_ImportExportForm
                 DropLine.Y2 = rect.Y
             End If
 
-            LineGraphic.DrawLine(New Pen(Color.Red), DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+            Using MarkerPen As New Pen(Color.Red)
+                LineGraphic.DrawLine(MarkerPen, DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+            End Using
             DropLine.IsDrawn = True
+            LineGraphic.Dispose()
         End If
 
     End Sub
@@ -287,7 +294,7 @@ Public Class DBMS_ImportExportForm
     ''' afterwards.
     ''' </summary>
     Private Sub lstALL_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstALL.DragDrop
-        If DraggingFile And lstSelected.SelectedIndex >= 0 Then
+        If DraggingFile And DroppedFrom Is lstSelected And lstSelected.SelectedIndex >= 0 Then
             lstALL.Items.Add(lstSelected.Items(lstSelected.SelectedIndex))
             If Me.Tag.ToString = "Report" Then
                 ' In Report mode the items must be Field_Info, or DirectCast throws.
@@ -315,7 +322,9 @@ Public Class DBMS_ImportExportForm
                 Else
                     BColor = Color.Black
                 End If
-                e.Graphics.DrawString(myList.Items(e.Index).ToString, e.Font, New SolidBrush(BColor), 2, e.Bounds.Y + 2)
+                Using TextBrush As New SolidBrush(BColor)
+                    e.Graphics.DrawString(myList.Items(e.Index).ToString, e.Font, TextBrush, 2, e.Bounds.Y + 2)
+                End Using
                 e.DrawFocusRectangle()
             End If
         Catch ex As Exception
@@ -326,8 +335,10 @@ Public Class DBMS_ImportExportForm
 
     Private Sub RightClickForm_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         ' The lists have no border, so a one-pixel frame is painted around each.
-        e.Graphics.DrawRectangle(New Pen(Color.CornflowerBlue), lstALL.Left - 1, lstALL.Top - 1, lstALL.Width + 1, lstALL.Height + 1)
-        e.Graphics.DrawRectangle(New Pen(Color.CornflowerBlue), lstSelected.Left - 1, lstSelected.Top - 1, lstSelected.Width + 1, lstSelected.Height + 1)
+        Using FramePen As New Pen(Color.CornflowerBlue)
+            e.Graphics.DrawRectangle(FramePen, lstALL.Left - 1, lstALL.Top - 1, lstALL.Width + 1, lstALL.Height + 1)
+            e.Graphics.DrawRectangle(FramePen, lstSelected.Left - 1, lstSelected.Top - 1, lstSelected.Width + 1, lstSelected.Height + 1)
+        End Using
 
     End Sub
 
@@ -364,6 +375,7 @@ Public Class DBMS_ImportExportForm
         btnSort.Enabled = False
         btnColumnWidths.Enabled = False
         btnAll.Enabled = True
+        CheckButtons()
 
     End Sub
 
@@ -501,6 +513,7 @@ Public Class DBMS_ImportExportForm
             lstALL.Items.Clear()
             btnAll.Enabled = False
             mSelectedListChanged = True
+            CheckButtons()
         End If
     End Sub
 
