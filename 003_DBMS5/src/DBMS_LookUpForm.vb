@@ -12,6 +12,7 @@ Public Class DBMS_LookUpForm
     Dim tblValues, tblInfo As DataTable
     Dim tblValuesTableInfo, tblInfoTableInfo As DATA_TABLE_INFO
     Dim mustSave As Boolean = False
+    Dim defaultEdited As Boolean = False
     Dim dataSaved As Boolean = False
     Dim mfieldName As String
 
@@ -82,6 +83,8 @@ Public Class DBMS_LookUpForm
         ' The checkboxes and default text are reset here, and initial stops those changes from
         ' marking the form as edited. It is cleared after the Try, so it is reset even if loading
         ' fails.
+        If defaultEdited Then testDefaultValue()
+        defaultEdited = False
         initial = True
 
         Try
@@ -244,8 +247,8 @@ Public Class DBMS_LookUpForm
             End If
 
             If ckbEnable.Checked Then
-                ' Unchecking stores 0, which also clears the lock, so re-enabling starts at 1.
-                infoRow("LookupType") = 1
+                ' Re-enabling stores the lock state that ckbLock shows.
+                If ckbLock.Checked Then infoRow("LookupType") = 2 Else infoRow("LookupType") = 1
             Else
                 infoRow("LookupType") = 0
             End If
@@ -323,6 +326,7 @@ Public Class DBMS_LookUpForm
 
     Private Sub txtDefaultValue_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDefaultValue.TextChanged
         If initial Then Return
+        defaultEdited = True
         DBMS_Main.LookUpOBJ.EditedFieldNameList(mfieldName)
         mustSave = True
     End Sub
@@ -431,7 +435,7 @@ Public Class DBMS_LookUpForm
         Dim answer As String = InputBox("Please enter LookUp value:", "Add LookUp")
         Try
 
-            If answer <> "" And DataIsOK(answer, mDataInfo) Then
+            If answer <> "" AndAlso DataIsOK(answer, mDataInfo) Then
                 addValueToLookUpTable(answer)
                 setButtons()
                 DBMS_Main.LookUpOBJ.EditedFieldNameList(mfieldName)
@@ -465,7 +469,7 @@ Public Class DBMS_LookUpForm
             If lstLookupVals.SelectedItems.Count <> 1 Then Return
             With CType(CType(lstLookupVals.SelectedItem, DBMS_LookupClass.listPair).Val, DataRow)
                 answer = InputBox("Please enter LookUp value:", "Edit LookUp", CType(.Item("Value"), String))
-                If answer <> "" And DataIsOK(answer, mDataInfo) Then
+                If answer <> "" AndAlso DataIsOK(answer, mDataInfo) Then
                     .Item("Value") = answer
                     getLookupValues(tblValues, lstLookupVals, mfieldName)
                     DBMS_Main.LookUpOBJ.EditedFieldNameList(mfieldName)
@@ -594,7 +598,7 @@ Public Class DBMS_LookUpForm
 
                             Dim changed As Boolean = False
                             For Each row As DataRow In dTable.Rows
-                                If row(colName) IsNot DBNull.Value Then
+                                If row(colName) IsNot DBNull.Value AndAlso DataIsOK(CType(row(0), String), mDataInfo) Then
                                     ' dTable has only the selected column, so row(0) is that
                                     ' column's value.
                                     Call addValueToLookUpTable(CType(row(0), String))
