@@ -240,6 +240,7 @@ Public Class DBMS_LookupClass
                     End If
 
                 End If
+                fmDBMSLookUPs.Dispose()
             End If
         Catch ex As Exception
             Module1.HandleError(True, ex, "", "DBMS_LookUpClass.ChangeLookups")
@@ -422,10 +423,12 @@ Public Class DBMS_LookupClass
                             ' Accepting after Update marks the rows unchanged, so a later Update
                             ' does not send them again.
                             lookUpTable.AcceptChanges()
+                            Me.mtblLookUpInfo = Nothing
                         End If
                         RaiseEvent LookUpsChanged(Me, Me.mDataTable)
                     End If
                 End If
+                fmPick.Dispose()
             End If
         Catch ex As Exception
             Module1.HandleError(True, ex, "", "DBMS_LookUpClass.ChangeRefinedSearchFields")
