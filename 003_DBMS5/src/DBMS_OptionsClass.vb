@@ -430,7 +430,7 @@ Public Class DBMS_OptionsClass
   End If
 
   ' The single-record view is resized only when the line limit actually changes.
-  If gDB.MaxDisplayLines <> CInt(mtxtMaxDispLines.Text) Then
+  If IsNumeric(mtxtMaxDispLines.Text) AndAlso gDB.MaxDisplayLines <> CInt(mtxtMaxDispLines.Text) Then
    gDB.MaxDisplayLines = CInt(mtxtMaxDispLines.Text)
    If SingleRecordObj IsNot Nothing Then SingleRecordObj.Resize()
   End If
