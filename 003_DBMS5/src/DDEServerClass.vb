@@ -334,12 +334,12 @@ Public Class DDEServerClass
         If Not HasClosed Then
             HasClosed = True
 
+            ' If we were running, do this also.
+            If bRunning Then DdeNameService(lInstID, hszDDEServer, 0, DNS_UNREGISTER)
+
             ' Cleanup handles and uninitialize, then exit
             If hszDDEServer <> 0 Then DdeFreeStringHandle(lInstID, hszDDEServer)
             If hszDDETopic <> 0 Then DdeFreeStringHandle(lInstID, hszDDETopic)
-
-            ' If we were running, do this also.
-            If bRunning Then DdeNameService(lInstID, hszDDEServer, 0, DNS_UNREGISTER)
 
             ' DdeUninitialize comes last because every earlier call needs lInstID to be valid.
             DdeUninitialize(lInstID)
