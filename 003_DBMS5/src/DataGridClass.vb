@@ -811,7 +811,10 @@ Public Class DataGridClass
             ' Save changes to database
             Dim ChangedValue As DataTable = mDataView.Table.GetChanges
 
-            mTableInfo.DataAdapter.Update(ChangedValue)
+            If ChangedValue IsNot Nothing Then
+                mTableInfo.DataAdapter.Update(ChangedValue)
+                mDataView.Table.AcceptChanges()
+            End If
         End If
     End Sub
 #End Region
@@ -959,7 +962,7 @@ Public Class DataGridClass
         ' A right click on the header of the current sort column asks for a prefix and jumps to
         ' the first row, in view order, whose value starts with it, ignoring case. For example,
         ' "ab" matches "ABC-100".
-        If e.RowIndex = -1 Then
+        If e.RowIndex = -1 AndAlso e.ColumnIndex >= 0 Then
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 Dim mFieldName As String = mDataGrid.Columns(e.ColumnIndex).Name
                 If mFieldName = mSortField Then
@@ -1143,7 +1146,8 @@ Public Class DataGridClass
                 ' elsewhere clears stale combos.
                 If mFieldInfo.HasLookUps AndAlso _
                             mFieldInfo.EditCombo Is Nothing = False AndAlso _
-                            mCellBeingEdited Is mDataGrid.Rows(e.RowIndex).Cells(e.ColumnIndex) = False Then
+                            (e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse _
+                            mCellBeingEdited Is mDataGrid.Rows(e.RowIndex).Cells(e.ColumnIndex) = False) Then
 
                     mFieldInfo.EditCombo.Visible = False
                 End If
@@ -1595,6 +1599,7 @@ Public Class DataGridClass
             ' RowsAdded fires for every row while binding. This flag stops DataGrid_RowsAdded from
             ' moving the position during the rebind.
             mInChangeDataView = True
+            If mDataView IsNot Nothing Then RemoveHandler mDataView.ListChanged, AddressOf DataView_ListChanged
             mDataView = NewDataView
 
             ' Clear out the grid control and refresh
@@ -2043,6 +2048,7 @@ Public Class DataGridClass
                         .WindowStyle = ProcessWindowStyle.Normal
                     End With
                     mProcess.Start()
+                    mProcess.Dispose()
                 Catch ex As Exception
                     MsgboxA("There is no associated application for this file type!")
                     ' This is here to trap the "no associated application" error
