@@ -44,6 +44,7 @@ Public Class DataTableClass
         AddHandler mTimer.Tick, AddressOf Timer_Tick
         AddHandler mAutomationTimer.Tick, AddressOf AutomationTimer_Tick
         AddHandler mParentPanel.MouseEnter, AddressOf ParentPanel_MouseEnter
+        AddHandler mSplitter.SplitterMoved, AddressOf Splitter_SplitterMoved
 
         ' mIsPinned starts False, so the state is applied here directly. PinPanel and UnPinPanel
         ' set mIsPinned themselves.
