@@ -16,7 +16,8 @@ Public Class DirTreeClass
     Private mFLTools As FLTools_Interface
 
     ''' <summary>
-    ''' This import is bound to fltools32.dll whatever library the constructor chooses.
+    ''' This import is bound to fltools32.dll; the constructor takes the control from mFLTools, which
+    ''' is bound to the library it loads.
     ''' </summary>
     Private Declare Function GetControl Lib "fltools32.dll" (ByVal Index As Integer) As Integer
 
@@ -54,7 +55,7 @@ Public Class DirTreeClass
             mFLTools = CType(New FLTools14, FLTools_Interface)
         End If
 
-        mDirTreeInstance = GetControl(1)
+        mDirTreeInstance = mFLTools.GetControl(1)
         mFLTools.DirTreeCreateWnd(mDirTreeInstance, x, y, nWidth, nHeight, hWind)
         SetCallback(mDirTreeInstance)
         mFLTools.DirTreeSetCurrentDir(mDirTreeInstance, "c:\")
