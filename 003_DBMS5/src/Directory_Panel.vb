@@ -32,6 +32,7 @@ Public Class Directory_Panel
     Private mInitialPath As String
     Private mPathWaitingToBeSet As String
     Private ThreadIsRunning As Boolean
+    Private ReadOnly mPathLock As New Object
     Private mPreserveCase As Boolean = False
     Private mSelectedFolder As String
 
@@ -173,11 +174,14 @@ Public Class Directory_Panel
                         ' While the background SetCurDir is still running, the file is parked in
                         ' mPathWaitingToBeSet so SetInitialPath selects it after the folder
                         ' change. A later value replaces an earlier pending one.
-                        If ThreadIsRunning Then
-                            mPathWaitingToBeSet = Value
-                        Else
-                            mFLTools.FilesPanelSetFullPath(mFilesPanelInstance, Value)
-                        End If
+                        ' The lock covers only the flag and the parked path, never a call into the
+                        ' tools library, so neither thread waits on the other's call.
+                        Dim IsParked As Boolean
+                        SyncLock mPathLock
+                            IsParked = ThreadIsRunning
+                            If IsParked Then mPathWaitingToBeSet = Value
+                        End SyncLock
+                        If Not IsParked Then mFLTools.FilesPanelSetFullPath(mFilesPanelInstance, Value)
                     End If
                 End If
             Catch ex As Exception
@@ -394,16 +398,18 @@ Public Class Directory_Panel
     End Property
 
     ''' <summary>
-    ''' Runs on the worker thread. The pending full path is applied only after the directory change,
-    ''' and the flag is cleared last so no new path is parked after the check.
+    ''' Runs on the worker thread. The pending full path is taken and the flag cleared together, so no
+    ''' new path is parked after the check; the path is applied only after the directory change.
     ''' </summary>
     Private Sub SetInitialPath()
+        Dim PathToSet As String
         mFLTools.FilesPanelSetCurDir(mFilesPanelInstance, mInitialPath)
-        If mPathWaitingToBeSet <> "" Then
-            mFLTools.FilesPanelSetFullPath(mFilesPanelInstance, mPathWaitingToBeSet)
+        SyncLock mPathLock
+            PathToSet = mPathWaitingToBeSet
             mPathWaitingToBeSet = ""
-        End If
-        ThreadIsRunning = False
+            ThreadIsRunning = False
+        End SyncLock
+        If PathToSet <> "" Then mFLTools.FilesPanelSetFullPath(mFilesPanelInstance, PathToSet)
     End Sub
 
     Public Sub RefreshFileList()
@@ -581,6 +587,8 @@ Public Class Directory_Panel
 
         Catch ex As Exception
             HandleError(True, ex, "", "Directory_Panel.NewDirectoryMenu_Clicked")
+        Finally
+            mForm.Dispose()
         End Try
     End Sub
 
@@ -626,6 +634,8 @@ Public Class Directory_Panel
 
         Catch ex As Exception
             HandleError(True, ex, "", "Directory_Panel.RenameDirectoryMenu_Clicked")
+        Finally
+            mForm.Dispose()
         End Try
     End Sub
 
@@ -739,7 +749,7 @@ Public Class Directory_Panel
                             ' message rather than re-showing the dialog.
                             bDone = True
                             Rename(CurrentFile, NewFile)
-                            RefreshFolderList()
+                            RefreshFileList()
                         Catch
                             MsgboxA("Cannot rename this folder!")
                         End Try
@@ -751,6 +761,8 @@ Public Class Directory_Panel
 
         Catch ex As Exception
             HandleError(True, ex, "", "Directory_Panel.RenameMenu_Clicked")
+        Finally
+            mForm.Dispose()
         End Try
 
     End Sub
