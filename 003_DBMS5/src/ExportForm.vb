@@ -35,7 +35,7 @@ Public Class ExportForm
                 End If
 
                 'is this item the last export item we did?
-                If LCase$(values(2)) = gVars.LastExportType Then
+                If LCase$(values(2)) = gVars.LastExportType AndAlso (mIsVector OrElse LCase$(values(1)) = "toraster") Then
                     ' If several entries match, the last one wins.
                     UseThisListIndex = ThisList.Items.Count - 1
                 End If
@@ -113,7 +113,9 @@ Public Class ExportForm
 
     Private Sub GroupPanel1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles GroupPanel1.Paint
         'dotnetbar group panel doesn't like this Listbox it seems
-        e.Graphics.DrawRectangle(New Pen(Color.CornflowerBlue), lstFormat.Left - 1, lstFormat.Top - 1, lstFormat.Width + 1, lstFormat.Height + 1)
+        Using borderPen As New Pen(Color.CornflowerBlue)
+            e.Graphics.DrawRectangle(borderPen, lstFormat.Left - 1, lstFormat.Top - 1, lstFormat.Width + 1, lstFormat.Height + 1)
+        End Using
     End Sub
 End Class
 
