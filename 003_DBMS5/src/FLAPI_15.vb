@@ -2749,19 +2749,19 @@ Public Class FLAPI_15
 
   Public Function GlobalAddAtom_A(ByVal lpString As String) As Short
     ' Converts the UShort from the native call to Short.
-    Return GlobalAddAtom(lpString)
+    Return System.BitConverter.ToInt16(System.BitConverter.GetBytes(GlobalAddAtom(lpString)), 0)
   End Function
   Private Function FastLookAPI_Interface_GlobalAddAtom(ByVal lpString As String) As Short Implements FastLookAPI_Interface.GlobalAddAtom
     Return GlobalAddAtom_A(lpString)
   End Function
   Public Function GlobalDeleteAtom_A(ByVal nAtom As Short) As Short
-    Return GlobalDeleteAtom(nAtom)
+    Return System.BitConverter.ToInt16(System.BitConverter.GetBytes(GlobalDeleteAtom(System.BitConverter.ToUInt16(System.BitConverter.GetBytes(nAtom), 0))), 0)
   End Function
   Private Function FastLookAPI_Interface_GlobalDeleteAtom(ByVal nAtom As Short) As Short Implements FastLookAPI_Interface.GlobalDeleteAtom
     Return GlobalDeleteAtom_A(nAtom)
   End Function
   Public Function GlobalGetAtomName_A(ByVal nAtom As Short, ByVal lpBuffer As System.Text.StringBuilder, ByVal nSize As Integer) As Integer
-    Return GlobalGetAtomName(nAtom, lpBuffer, nSize)
+    Return GlobalGetAtomName(System.BitConverter.ToUInt16(System.BitConverter.GetBytes(nAtom), 0), lpBuffer, nSize)
   End Function
   Private Function FastLookAPI_Interface_GlobalGetAtomName(ByVal nAtom As Short, ByVal lpBuffer As System.Text.StringBuilder, ByVal nSize As Integer) As Integer Implements FastLookAPI_Interface.GlobalGetAtomName
     Return GlobalGetAtomName_A(nAtom, lpBuffer, nSize)
