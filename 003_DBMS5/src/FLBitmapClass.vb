@@ -38,6 +38,7 @@ Public Class FLBitmapClass
     Private Const VK_MENU As Integer = 18
     Private Const VK_RIGHT_CLICK As Integer = 9999
     Private mLastSelectedIndex As Integer
+    Private mGridBitmapSize As Size
 #End Region
 #Region "Structures"
     Private Structure VARS
@@ -215,13 +216,6 @@ Public Class FLBitmapClass
                 Dim ScrollIncrement As Integer
 
                 ScrollIncrement = NumColumns
-
-                If m.WaitingForScrollEnd Then
-                    m.WaitingForScrollEnd = False
-                    Exit Sub
-                End If
-
-                m.WaitingForScrollEnd = True
 
                 Dim ScrollIndex As Integer = m.ListStartIndex
                 If MouseDelta > 0 Then
@@ -455,6 +449,10 @@ Public Class FLBitmapClass
                     mUnUnCatalogedBitmap.Dispose()
                     mUnUnCatalogedBitmap = Nothing
                 End If
+                If Not mSupportedInProBitmap Is Nothing Then
+                    mSupportedInProBitmap.Dispose()
+                    mSupportedInProBitmap = Nothing
+                End If
                 Select Case CIFolders.BitmapColor
                     Case 7
                         mBitmapBackground = Color.White
@@ -667,7 +665,7 @@ Public Class FLBitmapClass
             End If
             DebugOutput("NumCols: " & NumCols)
 
-            If NumRows = m.NumRows And NumCols = m.NumCols Then
+            If NumRows = m.NumRows And NumCols = m.NumCols And mGridBitmapSize = New Size(mBitmapWidth, mBitmapHeight) Then
                 DebugOutput("NumRows = m.NumRows And NumCols = m.NumCols")
                 Exit Sub
             End If
@@ -718,6 +716,7 @@ Public Class FLBitmapClass
             For i As Integer = 1 To UBound(mPictureArray)
                 mPictureArray(i).BitmapSize = NewBitmapSize
             Next
+            mGridBitmapSize = NewBitmapSize
 
             If mlblFooter Is Nothing Then
                 mlblFooter = New Label
@@ -894,6 +893,7 @@ Public Class FLBitmapClass
                 .Left = (mDisplayPanel.Width - .Width) / 2
                 .Height = 24
             End With
+            g.Dispose()
             DebugOutput("SetUpCatalogPage - End")
         Catch ex As Exception
             HandleError(True, ex, "", "FLBitmapClass.SetUpCatalogPage")
@@ -1157,6 +1157,9 @@ Public Class FLBitmapClass
             LeftLoc = (mBitmapWidth - SF.Width) / 2
             TopLoc = (TopLoc + SF.Height)
             g.DrawString("Pro Version", ItalicFont, f, LeftLoc, TopLoc)
+            ItalicFont.Dispose()
+            f.Dispose()
+            g.Dispose()
         End If
 
         Return mSupportedInProBitmap
@@ -1182,6 +1185,9 @@ Public Class FLBitmapClass
             LeftLoc = (mBitmapWidth - SF.Width) / 2
             TopLoc = (TopLoc + SF.Height)
             g.DrawString("FileType", ItalicFont, f, LeftLoc, TopLoc)
+            ItalicFont.Dispose()
+            f.Dispose()
+            g.Dispose()
         End If
 
         Return mUnsupportedBitmap
@@ -1202,7 +1208,11 @@ Public Class FLBitmapClass
             SF = g.MeasureString("Not Cataloged", Font)
             LeftLoc = CInt((mBitmapWidth - SF.Width) / 2)
             TopLoc = CInt((mBitmapHeight - (Font.Height)) / 2)
-            g.DrawString("Not Cataloged", Font, New SolidBrush(mBitmapForground), LeftLoc, TopLoc)
+            Dim b As New SolidBrush(mBitmapForground)
+            g.DrawString("Not Cataloged", Font, b, LeftLoc, TopLoc)
+            b.Dispose()
+            Font.Dispose()
+            g.Dispose()
         End If
 
         Return mUnUnCatalogedBitmap
@@ -1426,6 +1436,7 @@ Public Class FLBitmapClass
 
                 PresentInProgressPage(m.CurFolder)
             Else
+                ReDim Preserve mFoldersBeingCataloged(UBound(mFoldersBeingCataloged) - 1)
                 MsgboxA("Cannot find " & m.CreateBitmapEXE & "!")
             End If
         Catch ex As Exception
