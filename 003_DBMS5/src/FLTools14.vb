@@ -509,9 +509,9 @@ Public Class FLTools14
         Dim i As Integer = FLUserGetTotalIniEntries(iset, bBuffStr, Size)
         ' The whole array is decoded, so the string is always Size + 3 characters long, with
         ' embedded and trailing null characters kept. Callers split or trim at the nulls
-        ' themselves. ASCII decoding turns every byte above 127 into a question mark, even though
-        ' the outgoing strings use the ANSI code page.
-        BuffStr = System.Text.Encoding.ASCII.GetChars(bBuffStr)
+        ' themselves. The bytes are decoded with the system ANSI code page, the same one the
+        ' outgoing strings use.
+        BuffStr = System.Text.Encoding.Default.GetChars(bBuffStr)
         Return i
     End Function
 
@@ -523,9 +523,8 @@ Public Class FLTools14
         ' As above, the array holds Size + 3 bytes while the native side is told Size.
         Dim bBuffStr(Size + 2) As Byte
         Dim i As Integer = FLUserGetTotalIniEntriesInSection(iset, szSection, bBuffStr, Size)
-        ' The same ASCII decoding applies. Bytes above 127 become question marks, and the null
-        ' characters stay in the result.
-        szBuffer = System.Text.Encoding.ASCII.GetChars(bBuffStr)
+        ' The same ANSI code page decoding applies, and the null characters stay in the result.
+        szBuffer = System.Text.Encoding.Default.GetChars(bBuffStr)
         Return i
     End Function
 
