@@ -73,6 +73,7 @@ Public Class FastLookWindowCollection
             If mFLEngineHndl = 0 Then
                 MsgboxA("Failed to load the FastLook Engine!")
                 ' mFLEngineHndl stays 0 on this path, so Dispose will not try to free the library.
+                ReDim mWindowList(0)
                 Exit Sub
             End If
             FLAPI.SetBypassSwitch(3, 99123811)
@@ -439,7 +440,7 @@ Public Class FastLookWindowCollection
         If Me.mUseMDITabs Then
             Me.mDockSite.Visible = False
             Me.mDockSite.Visible = True
-            For i = 0 To Me.mBarMngr.Bars.Count - 1
+            For i = Me.mBarMngr.Bars.Count - 1 To 0 Step -1
                 If Left(Me.mBarMngr.Bars(i).Name, 7) = "docDock" Then
                     Me.mBarMngr.Bars.Remove(Me.mBarMngr.Bars(i))
                 End If
@@ -523,19 +524,20 @@ Public Class FastLookWindowCollection
                             ' here. Its engine window is still closed above, and CloseAllWindows
                             ' resets the list itself afterwards.
                             If Not Me.mWindowList(i).IsClosing Then
-                                If CloseParent Then
-                                    If Me.mUseMDITabs Then
-                                        If Me.mWindowList(i).ParentTab IsNot Nothing Then
-                                            DebugOutput("CloseWindow calling CloseThisTab")
-                                            Me.CloseThisTab(Me.mWindowList(i).ParentTab)
-                                        End If
-                                    ElseIf Me.mWindowList(i).ParentForm IsNot Nothing Then
-                                        Me.mWindowList(i).ParentForm.Close()
-                                    End If
-                                End If
+                                Dim ClosingWindow As FastLookWindow = Me.mWindowList(i)
                                 'clear this window from the list
                                 Me.mWindowList(i) = Nothing
                                 n = n - 1
+                                If CloseParent Then
+                                    If Me.mUseMDITabs Then
+                                        If ClosingWindow.ParentTab IsNot Nothing Then
+                                            DebugOutput("CloseWindow calling CloseThisTab")
+                                            Me.CloseThisTab(ClosingWindow.ParentTab)
+                                        End If
+                                    ElseIf ClosingWindow.ParentForm IsNot Nothing Then
+                                        ClosingWindow.ParentForm.Close()
+                                    End If
+                                End If
                             End If
                         End If
                     End If
@@ -757,6 +759,7 @@ Public Class FastLookWindowCollection
                 If Res = 0 Then
                     ParentChildForm.Close()
                     mWindowOpenError = mWindowList(Me.mWindowList.GetUpperBound(0)).WindowOpenError
+                    ReDim Preserve mWindowList(mWindowList.GetUpperBound(0) - 1)
                     Return 0
                 Else
                     Try
@@ -802,6 +805,7 @@ Public Class FastLookWindowCollection
                         If AnyBarDeleted Then Exit For
                     Next
                     mWindowOpenError = mWindowList(Me.mWindowList.GetUpperBound(0)).WindowOpenError
+                    ReDim Preserve mWindowList(mWindowList.GetUpperBound(0) - 1)
                     Return 0
                 Else
                     mWindowList(Me.mWindowList.GetUpperBound(0)).ParentTab = ThisDoc
@@ -893,7 +897,11 @@ Public Class FastLookWindowCollection
             ' moved.
             gVars.SwitchingToTabs = True
             Me.mDockSite.Visible = True
-            Me.CreateDocBar()
+            If Me.mDocBarIsCreated Then
+                Me.mLastActiveDocBar = Me.mMDIBar
+            Else
+                Me.CreateDocBar()
+            End If
             For Each ThisWindow In Me.mWindowList
                 If ThisWindow IsNot Nothing Then
                     If ThisWindow.Channel <> 0 Then
@@ -1092,6 +1100,7 @@ Public Class FastLookWindowCollection
 
             '    ' We will listen for events to know when new tabstrip is created so it can
             '    ' hook the click message and bring selected MDI child to front
+            RemoveHandler Me.mBarMngr.BarTearOff, AddressOf DotNetBarManager1_BarTearOff
             AddHandler Me.mBarMngr.BarTearOff, AddressOf DotNetBarManager1_BarTearOff
             AddHandler Me.mMDIBar.DockTabClosing, AddressOf DocumentBar_DockTabClosing
             AddHandler Me.mMDIBar.DockTabChange, AddressOf DocumentBar_DockTabChange
