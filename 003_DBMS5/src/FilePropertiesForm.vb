@@ -21,7 +21,7 @@ Public Class FilePropertiesForm
             ' The caller must store the file path in Tag before showing the dialog.
             FileName = CStr(Me.Tag)
             lblFileName.Text = Path.GetFileName(FileName)
-            lblLocation.Text = Path.GetFullPath(FileName)
+            lblLocation.Text = Path.GetDirectoryName(Path.GetFullPath(FileName))
             Dim FTypeInfo As File_Type_Info = GetFileTypeInfo(FileName)
             lblType.Text = FTypeInfo.DisplayString
             ' Size is shown as a plain byte count.
