@@ -144,7 +144,7 @@ Public Class FontSelectionForm
     End Sub
 
     Private Sub lstFont_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstFont.SelectedIndexChanged
-        Dim NewFont As System.Drawing.FontFamily
+        Dim NewFont As System.Drawing.FontFamily = Nothing
 
         Try : lblFont.Text = CStr(lstFont.Items(lstFont.SelectedIndex))
             ' Throws into the Catch if the name is not an installed family.
@@ -182,7 +182,9 @@ Public Class FontSelectionForm
             End If
 
         Catch e1 As Exception
-            HandleError(True, e1, "lstFont_SelectedIndexChanged")
+            HandleError(True, e1, , "lstFont_SelectedIndexChanged")
+        Finally
+            If NewFont IsNot Nothing Then NewFont.Dispose()
         End Try
     End Sub
 
