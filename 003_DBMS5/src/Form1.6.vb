@@ -967,7 +967,7 @@ Partial Public Class Form1
                 ' lookup by name therefore reaches it separately from "ID_L_Previous".
                 btn = New DevComponents.DotNetBar.ButtonItem
                 btn.ImageIndex = 38
-                btn.GlobalName = "ID_L_Previous"
+                btn.GlobalName = "ID_L_Prev_History"
                 btn.Name = "ID_L_Prev_History"
                 btn.Text = "Previous Link/Link History"
                 btn.Tooltip = "Previous Link/Link History"
