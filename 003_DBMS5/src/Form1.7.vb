@@ -275,7 +275,7 @@ Partial Public Class Form1
         Try
             DebugOutput("ExpandTimer_Tick")
 
-            IncrPanelWidth = NavPnlStatus.ExpandedWidth + 10
+            If IncrPanelWidth = 0 Then IncrPanelWidth = 10
 
             If IncrPanelWidth < NavPnlStatus.ExpandedWidth Then
                 NavPanel.Width = IncrPanelWidth
@@ -287,6 +287,7 @@ Partial Public Class Form1
                 NavPanel.Width = NavPnlStatus.ExpandedWidth
 
                 t.Enabled = False
+                IncrPanelWidth = 0
             End If
 
         Catch ex As Exception
@@ -337,6 +338,7 @@ Partial Public Class Form1
         ' Leaving the list clears the tips. MouseHover turns them back on.
         ToolTip1.Active = False
         ToolTip1.RemoveAll()
+        LastListIndex = -1
     End Sub
 
     Private Sub lstLastViewed_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstLastViewed.DoubleClick

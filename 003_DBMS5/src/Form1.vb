@@ -96,7 +96,7 @@ Partial Public Class Form1
     ''' This stays Nothing until a form instance is assigned, so check it before use.
     ''' </summary>
     Private IR_Form As InstantResponseForm
-    Private LastListIndex As Integer
+    Private LastListIndex As Integer = -1
 
 #End Region
 
