@@ -249,7 +249,7 @@ Partial Public Class Form1
         Try
 
             ' The view is disposed before its tab is removed, and the tab item is disposed last.
-            DGC.DataView.Dispose()
+            If Not DGC Is Nothing Then DGC.DataView.Dispose()
             CurTabStrip.Tabs.Remove(mytab)
 
             mytab.Dispose()
@@ -277,7 +277,7 @@ End Class
 Public Class TestMessageFilter
 
     Implements IMessageFilter
-    Private Declare Unicode Function SendMessage Lib "user32.dll" Alias "SendMessage" _
+    Private Declare Unicode Function SendMessage Lib "user32.dll" Alias "SendMessageW" _
          (ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As Integer
 
     Public Function PreFilterMessage(ByRef m As System.Windows.Forms.Message) As Boolean Implements System.Windows.Forms.IMessageFilter.PreFilterMessage
