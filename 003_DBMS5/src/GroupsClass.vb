@@ -29,7 +29,7 @@ Public Class GroupsClass
     ''' <summary>
     ''' Index of the file-list item whose path is the current tooltip text, or -1 when none.
     ''' </summary>
-    Private mLastListIndex As Integer
+    Private mLastListIndex As Integer = -1
     Private mSortFileList As Boolean = False
     Public Event GroupsFolderChanged(ByVal NewFolder As String)
     ''' <summary>
@@ -119,6 +119,7 @@ Public Class GroupsClass
                 If mGroupsDir.EndsWith("\") = False Then _
                 mGroupsDir &= "\"
                 'also get groups list
+                mFileList.Items.Clear()
                 FillGroupList()
             Else
                 mGroupsDir = ""
@@ -202,6 +203,8 @@ Public Class GroupsClass
         Catch ex As Exception
             HandleError(True, ex, "", "GroupsClass.AddTheseFilesToGroup")
             groupsform.Close()
+        Finally
+            groupsform.Dispose()
         End Try
 
     End Sub
@@ -220,7 +223,11 @@ Public Class GroupsClass
         End If
         GroupFile = mGroupsDir & GroupName & ".flg"
 
-        Return CreateThisGroup(GroupName, SelectGroup)
+        If Not CreateThisGroup(GroupName, SelectGroup) Then Return False
+        For Each lvItem As ListViewItem In mGroupsList.Items
+            If lvItem.Text = GroupName Then GroupFile = CStr(lvItem.Tag)
+        Next
+        Return True
 
     End Function
     Public Sub PrintGroupFile(ByVal ChannelNo As Integer, ByVal GroupFile As String, ByVal UseDialog As Integer)
