@@ -15,8 +15,8 @@ Public Class InstantResponseForm
                 RestoreFLFromStandby()
             End If
 
-        Catch
-
+        Catch ex As Exception
+            HandleError(True, ex, "", "InstantResponseForm.btnClose_Click")
         End Try
     End Sub
     Private Sub lblRestoreFastLook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblRestoreFastLook.Click
@@ -38,7 +38,7 @@ Public Class InstantResponseForm
         chkAutoRunEnabled.Checked = gVars.UseStealthMode
         ' Anchors the form to the bottom-right of the primary working area, e.g. 1920x1040 minus
         ' 260x288 gives (1660, 752).
-        Me.Location = New Point(Screen.PrimaryScreen.WorkingArea.Width - Me.Width, Screen.PrimaryScreen.WorkingArea.Height - Me.Height)
+        Me.Location = New Point(Screen.PrimaryScreen.WorkingArea.Right - Me.Width, Screen.PrimaryScreen.WorkingArea.Bottom - Me.Height)
     End Sub
 
     Private Sub chkStandyEnabled_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkStandyEnabled.CheckedChanged
