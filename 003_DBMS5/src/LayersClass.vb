@@ -569,13 +569,19 @@ Public Class LayersClass
             Dim fnt = e.Font
             ' The text starts at x+35, which clears the colour swatch (x 3 to 15) and the tick
             ' image at x 17.
-            e.Graphics.DrawString(mLayerList.Items(e.Index).ToString, fnt, New SolidBrush(e.ForeColor), e.Bounds.X + 35, e.Bounds.Y + 2)
+            Using textBrush As New SolidBrush(e.ForeColor)
+                e.Graphics.DrawString(mLayerList.Items(e.Index).ToString, fnt, textBrush, e.Bounds.X + 35, e.Bounds.Y + 2)
+            End Using
 
             ' This centres the 12-pixel swatch. With an item height of 18 it gives (18-12)/2 = 3.
             Dim H1 As Integer = (e.Bounds.Height - 12) / 2
             Dim Color As System.Drawing.Color = GetColorForThisFLColor(DirectCast(mLayerList.Items(e.Index), Layer_Item).Color)
-            e.Graphics.FillRectangle(New SolidBrush(Color), 3, e.Bounds.Y + H1, 12, 12)
-            e.Graphics.DrawRectangle(New Pen(Drawing.Color.Black), 3, e.Bounds.Y + H1, 12, 12)
+            Using fillBrush As New SolidBrush(Color)
+                e.Graphics.FillRectangle(fillBrush, 3, e.Bounds.Y + H1, 12, 12)
+            End Using
+            Using borderPen As New Pen(Drawing.Color.Black)
+                e.Graphics.DrawRectangle(borderPen, 3, e.Bounds.Y + H1, 12, 12)
+            End Using
 
             ' MouseUp hit-tests the same columns: 16 < X < 33 toggles the tick, and 3 < X < 16
             ' opens the palette.
@@ -620,6 +626,9 @@ Public Class LayersClass
         DebugOutput("mlayerlist_DoubleClick")
         ' Toggling by double-click only applies when exactly one row is selected.
         If mLayerList.SelectedItems.Count <> 1 Then Exit Sub
+        ' In the tick column the first click of the gesture has already toggled the row.
+        Dim p As Point = mLayerList.PointToClient(Control.MousePosition)
+        If p.X > 16 And p.X < 33 Then Exit Sub
         If DirectCast(mLayerList.SelectedItem, Layer_Item).Checked Then
             DirectCast(mLayerList.SelectedItem, Layer_Item).Checked = False
         Else
