@@ -40,7 +40,7 @@ Public Class LayoutViewsClass
   End Sub
 
   ''' <summary>
-  ''' The tree is touched only when the value changes.
+  ''' The tree's enabled state is set on every assignment.
   ''' </summary>
   Public Property Enabled() As Boolean
     Get
@@ -49,8 +49,8 @@ Public Class LayoutViewsClass
     Set(value As Boolean)
       If value <> mEnabled Then
         mEnabled = value
-        mViewsList.Enabled = mEnabled
       End If
+      mViewsList.Enabled = mEnabled
     End Set
   End Property
 
@@ -186,6 +186,8 @@ Public Class LayoutViewsClass
           End If ' If sViewName = "" Then
 
           ViewName = New String(Chr(0), 256)
+          ' Clear buffer
+          sb.Length = 0
           ' Get the next name.
           iStatus1 = DBMS_Main.FLAPI.GetNextViewName(gChannel, sb)
         Loop
@@ -197,6 +199,8 @@ Public Class LayoutViewsClass
         Exit Sub
 
       End If
+
+      Enabled = True
 
       ' Views nested under layouts are visible without the user expanding each one.
       mViewsList.ExpandAll()
@@ -292,6 +296,8 @@ Public Class LayoutViewsClass
             ' Get the next name.
             iStatus1 = DBMS_Main.FLAPI.GetNextLayoutName(gChannel, sb)
           Loop
+
+          sb.Length = 0
 
           iStatus1 = DBMS_Main.FLAPI.GetFirstViewName(gChannel, sb)
           ' Loop while status>=1
