@@ -144,16 +144,17 @@ Public Class LinkRollOverClass
                 LinkLocationPt = CurLayout.PointToClient(New Drawing.Point(Cursor.Position.X, Cursor.Position.Y))
               End If
 
+              Dim OldImage As Drawing.Image = mPreviewPanel.Image
               With mPreviewPanel
                 .Location = LinkLocationPt
                 .Image = CatInfo.Bitmap
                 .Parent = CurLayout
                 .Visible = True
               End With
-              ' DoEvents lets the picture box paint the image before the bitmap is disposed on the
-              ' next line.
+              ' DoEvents lets the picture box paint the image; the bitmap it showed before is
+              ' disposed on the next line.
               Application.DoEvents()
-              CatInfo.Bitmap.Dispose()
+              If OldImage IsNot Nothing AndAlso OldImage IsNot CatInfo.Bitmap Then OldImage.Dispose()
 
             End If 'If CatInfo.Cataloged = True Then
 
