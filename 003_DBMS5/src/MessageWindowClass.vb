@@ -90,6 +90,7 @@ Public Class MessageWindowClass
     Private Declare Function DestroyWindow Lib "user32.dll" (ByVal hWnd As Int32) As Int32
     Private Declare Function GetLastError Lib "kernel32.dll" () As Int32
     Private Declare Function UnregisterClass Lib "user32.dll" Alias "UnregisterClassA" (ByVal lpClassName As String, ByVal hInstance As Int32) As Int32
+    Private Declare Function UnregisterClass Lib "user32.dll" Alias "UnregisterClassA" (ByVal lpClassName As String, ByVal hInstance As IntPtr) As Int32
     Public Delegate Function EnumWinProcDel(ByVal lhWnd As Int32, ByVal lParam As Int32) As Int32
     Private Declare Function EnumWindows Lib "user32" (ByVal lpEnumFunc As EnumWinProcDel, ByVal lParam As Integer) As Integer
     Private Declare Function GetClassName Lib "user32" Alias "GetClassNameA" (ByVal hwnd As Int32, ByVal lpClassName As String, ByVal nMaxCount As Int32) As Int32
@@ -188,7 +189,7 @@ Public Class MessageWindowClass
             Call DestroyWindow(mWindowHandle)
         End If
         ' Frees the class name so a later instance can register it again.
-        retVal = UnregisterClass(CLASS_NAME, hInstance.ToInt32)
+        retVal = UnregisterClass(CLASS_NAME, hInstance)
     End Sub
 
     ''' <summary>
