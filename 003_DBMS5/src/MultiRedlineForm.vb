@@ -108,8 +108,12 @@ Public Class MultiRedlineForm
             FLAPI.SetRedlineFileStatus(gChannel, CStr(Me.ListView1.SelectedItems(0).Tag), 2, 1, "")
             Me.txtCurrentFile.Text = CStr(Me.ListView1.SelectedItems(0).Tag)
             ' Checking the item fires ItemCheck, which makes the new editable file visible and
-            ' redraws it.
-            Me.ListView1.SelectedItems(0).Checked = True
+            ' redraws it. An item that is already checked raises no ItemCheck, so it is redrawn here.
+            If Me.ListView1.SelectedItems(0).Checked Then
+                FLAPI.SendFLCommand(gChannel, 103, 0)
+            Else
+                Me.ListView1.SelectedItems(0).Checked = True
+            End If
         End If
         Me.ListView1.Focus()
     End Sub
