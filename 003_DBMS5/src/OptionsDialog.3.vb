@@ -555,7 +555,9 @@ Partial Public Class OptionsDialog
             'this is the file that is in the app temp folder that will be normal printed
             txtPCPFile.Text = PCPsettings.PcpFile
             'note that the temp file name is always the same for batch and normal print
-            PCPsettings.TmpPcpFile = gVars.FL_TempPath + "\" + System.IO.Path.GetFileName(System.IO.Path.GetTempFileName)
+            Dim SysTmpFile As String = System.IO.Path.GetTempFileName
+            PCPsettings.TmpPcpFile = gVars.FL_TempPath + "\" + System.IO.Path.GetFileName(SysTmpFile)
+            System.IO.File.Delete(SysTmpFile)
 
             'set the value
             Select Case PCPsettings.UsePCP
@@ -695,22 +697,6 @@ Partial Public Class OptionsDialog
                 Me.txtDefaultRedSymbol.Enabled = False
                 Me.btnDefaultRedSymbol.Enabled = False
             End If
-            ' enable link file folder
-            If chkUseLinkFileFolder.Checked = True Then
-                Me.txtLinkFileFolder.Enabled = True
-                Me.btnLinkFileFolder.Enabled = True
-            Else
-                Me.txtLinkFileFolder.Enabled = False
-                Me.btnLinkFileFolder.Enabled = False
-            End If
-            ' enable link symbol
-            If chkUseDefaultLinkSymbol.Checked = True Then
-                Me.txtDefaultLinkSymbol.Enabled = True
-                Me.btnDefaultLinkSymbol.Enabled = True
-            Else
-                Me.txtDefaultLinkSymbol.Enabled = False
-                Me.btnDefaultLinkSymbol.Enabled = False
-            End If
 
             'maintain global layer properties
             FLAPI.GetFLConfig(gChannel, 30, Tmp, Buffer)
@@ -736,6 +722,23 @@ Partial Public Class OptionsDialog
             FLAPI.GetFLConfig(gChannel, 28, Tmp, Buffer)
             Me.chkUseDefaultLinkSymbol.Checked = CBool(-1 * Tmp)
             Me.txtDefaultLinkSymbol.Text = Buffer.ToString
+
+            ' enable link file folder
+            If chkUseLinkFileFolder.Checked = True Then
+                Me.txtLinkFileFolder.Enabled = True
+                Me.btnLinkFileFolder.Enabled = True
+            Else
+                Me.txtLinkFileFolder.Enabled = False
+                Me.btnLinkFileFolder.Enabled = False
+            End If
+            ' enable link symbol
+            If chkUseDefaultLinkSymbol.Checked = True Then
+                Me.txtDefaultLinkSymbol.Enabled = True
+                Me.btnDefaultLinkSymbol.Enabled = True
+            Else
+                Me.txtDefaultLinkSymbol.Enabled = False
+                Me.btnDefaultLinkSymbol.Enabled = False
+            End If
 
 
             'set the zoom state to the stored link ZM values
@@ -867,7 +870,7 @@ Partial Public Class OptionsDialog
                 Me.btnRemoveFontPath.Enabled = False
                 Me.btnCadFontPath.Enabled = False
                 Me.txtFontLibrary.Enabled = False
-                Me.btnDGNFontLibrary.Enabled = True
+                Me.btnDGNFontLibrary.Enabled = False
             End If
 
             '**********************************************************************************************************
