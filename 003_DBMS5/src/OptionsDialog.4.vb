@@ -50,10 +50,10 @@ Partial Public Class OptionsDialog
       If rdoNoPCP.Checked = True Then
         PCPsettings.UsePCP = 0
         PCPsettings.PcpFile = ""
-        ' Val reads only the leading number and gives 0 for text without one. Only values above 1
-        ' are rejected here.
+        ' Val reads only the leading number and gives 0 for text without one. Negative values and
+        ' values above 1 are rejected here; 0, which the dialog shows for an unset width, is kept.
         dblVal = Microsoft.VisualBasic.Val((Me.txtPenWidth.Text))
-        If dblVal > 1 Then
+        If dblVal < 0 Or dblVal > 1 Then
           MsgboxA("The pen width must be between .001 and 1!")
           SetOptions = False
           Exit Function
@@ -268,7 +268,7 @@ Partial Public Class OptionsDialog
         bIsOK = False
         ' The multiplier goes to the engine as text. An empty or non-numeric entry stops the save.
         If txtMultiplier.Text <> "" Then
-          If IsNumeric(txtMultiplier.Text) = True Then
+          If IsNumeric(txtMultiplier.Text) = True AndAlso CDbl(txtMultiplier.Text) > 0 Then
             bIsOK = True
             FLAPI.SetFLConfig(gChannel, FLCGS.USER_UNIT_MULTIPLIER, 0, txtMultiplier.Text)
           End If
