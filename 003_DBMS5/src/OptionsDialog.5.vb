@@ -91,7 +91,7 @@ Partial Public Class OptionsDialog
                         ThisChrIndex += 1
                         ' A CR is turned into ^R and a directly following LF is skipped, so CRLF
                         ' yields one ^R instead of two.
-                        If WorkingText.Substring(ThisChrIndex, 1) = ControlChars.Lf Then ThisChrIndex += 1
+                        If ThisChrIndex < WorkingText.Length AndAlso WorkingText.Substring(ThisChrIndex, 1) = ControlChars.Lf Then ThisChrIndex += 1
                     Case Else
                         'Otherwise just append the char to the return string
                         StampStr += ThisChr
@@ -582,7 +582,11 @@ Partial Public Class OptionsDialog
             G.DrawLine(GPen, MidWidth, LineFromTop, MidWidth, SelTop)
             G.DrawLine(GPen, MidWidth, LineFromBottom, MidWidth, SelBottom)
 
+            G.Dispose()
+            GPen.Dispose()
+            Dim OldImage As Image = pnlPickBox.BackgroundImage
             pnlPickBox.BackgroundImage = PBImage
+            If OldImage IsNot Nothing Then OldImage.Dispose()
         Catch ex As Exception
             HandleError(True, ex, "", "DrawPickBox")
         End Try
