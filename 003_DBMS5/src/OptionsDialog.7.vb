@@ -64,6 +64,8 @@ Partial Public Class OptionsDialog
                         ' own CheckedChanged handler, which restores its control enablement.
                         PCPsettings.LastSelectedOption.Checked = True
                     End If
+                Else
+                    PCPsettings.LastSelectedOption = rdoACADCTB
                 End If
 
             End If
@@ -192,7 +194,7 @@ Partial Public Class OptionsDialog
 
                 ' Any other PCP path is kept. An FL.PCP left over from the FL option triggers a
                 ' new pick, because that file may not serve as an ACAD PCP.
-                If txtPCPFile.Text = "" Or LCase$(Path.GetFileName(txtPCPFile.Text)) = "fl.pcp" Then
+                If txtPCPFile.Text = "" Or LCase$(Path.GetFileName(txtPCPFile.Text)) = "fl.pcp" Or LCase$(Path.GetExtension(txtPCPFile.Text)) = ".ctb" Then
                     Dim xfer As New Windows.Forms.OpenFileDialog
                     xfer.Title = "Select an ACAD PCP file:"
                     xfer.Filter = "AutoCAD PCP File (*.pcp)|*.pcp"
@@ -209,6 +211,8 @@ Partial Public Class OptionsDialog
                     Else
                         PCPsettings.LastSelectedOption.Checked = True
                     End If
+                Else
+                    PCPsettings.LastSelectedOption = rdoACADPCP
                 End If
             End If
 
@@ -226,7 +230,7 @@ Partial Public Class OptionsDialog
             If rdoACADPCP.Checked = True Then
                 xfer.Title = "Select an ACAD PCP file:"
                 xfer.Filter = "AutoCAD PCP File (*.pcp)|*.pcp"
-                If txtPCPFile.Text <> "" Then xfer.InitialDirectory = txtPCPFile.Text
+                If txtPCPFile.Text <> "" Then xfer.InitialDirectory = Path.GetDirectoryName(txtPCPFile.Text)
                 If xfer.ShowDialog = Windows.Forms.DialogResult.OK Then
                     If LCase$(Path.GetFileName(xfer.FileName)) = "fl.pcp" Then
                         MsgboxA("You cannot select an FL.PCP file for use as an ACAD PCP.")
@@ -256,7 +260,7 @@ Partial Public Class OptionsDialog
             Else
                 xfer.Title = "Select an ACAD CTB file:"
                 xfer.Filter = "AutoCAD CTB File (*.ctb)|*.ctb"
-                If txtPCPFile.Text <> "" Then xfer.InitialDirectory = txtPCPFile.Text
+                If txtPCPFile.Text <> "" Then xfer.InitialDirectory = Path.GetDirectoryName(txtPCPFile.Text)
                 If xfer.ShowDialog = Windows.Forms.DialogResult.OK Then
                     txtPCPFile.Text = UCase$(xfer.FileName)
                 End If
