@@ -127,6 +127,8 @@ Public Class PreviewClass
         ' Saved as "X,Y,Width,Height", the same format read back when the form is next created.
         sin = mPrevForm.Location.X & "," & mPrevForm.Location.Y & "," & mPrevForm.Size.Width & "," & mPrevForm.Size.Height
         FLUser.WriteString("PreviewPos", sin)
+        ' The closed form is disposed, so the next preview creates a new one.
+        mPrevForm = Nothing
     End Sub
     '
     Private Sub mPictBox_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -146,6 +148,8 @@ Public Class PreviewClass
     End Sub
     '
     Private Sub SizeBitmap(ByVal Resize As Boolean)
+        Dim oldBitmap As Bitmap = mBitmap
+        Dim oldOriginal As Bitmap = mOriginalBitmap
         ' only do this if resize is false
         If Not Resize AndAlso mBMPHandle <> 0 Then  ' make a real bitmap
             ' FromHbitmap copies the GDI bitmap, so the handle is deleted straight after to avoid
@@ -159,17 +163,19 @@ Public Class PreviewClass
         If mIsRealBitmap Then
             'check the size
             If mOriginalBitmap.Width > mPictBox.Width Or mOriginalBitmap.Height > mPictBox.Height Then
-                ' Fits the axis that overflows more. E.g. a 400x300 image in a 200x180 box
-                ' overflows 200 by width and 120 by height, so it is scaled to 200x150.
-                If mOriginalBitmap.Width - mPictBox.Width > mOriginalBitmap.Height - mPictBox.Height Then
+                ' Fits the axis that overflows by the larger ratio. E.g. a 400x300 image in a 200x180 box
+                ' is 2 times too wide and 1.67 times too tall, so it is scaled to 200x150.
+                If CLng(mOriginalBitmap.Width) * mPictBox.Height > CLng(mOriginalBitmap.Height) * mPictBox.Width Then
                     Dim newBitmap As New Bitmap(mPictBox.Width, CInt(mPictBox.Width * (mOriginalBitmap.Height / mOriginalBitmap.Width)))
                     Dim newGraphics As Graphics = Graphics.FromImage(newBitmap)
                     newGraphics.DrawImage(mOriginalBitmap, 0, 0, newBitmap.Width, newBitmap.Height)
+                    newGraphics.Dispose()
                     mBitmap = newBitmap
                 Else
                     Dim newBitmap As New Bitmap(CInt(mPictBox.Height * (mOriginalBitmap.Width / mOriginalBitmap.Height)), mPictBox.Height)
                     Dim newGraphics As Graphics = Graphics.FromImage(newBitmap)
                     newGraphics.DrawImage(mOriginalBitmap, 0, 0, newBitmap.Width, newBitmap.Height)
+                    newGraphics.Dispose()
                     mBitmap = newBitmap
                 End If
             Else
@@ -177,7 +183,7 @@ Public Class PreviewClass
             End If
         Else
             'now create a bitmap
-            mBitmap = New Bitmap(mPictBox.Width, mPictBox.Height)
+            mBitmap = New Bitmap(Math.Max(1, mPictBox.Width), Math.Max(1, mPictBox.Height))
             Dim newGraphics As Graphics = Graphics.FromImage(mBitmap)
             newGraphics.Clear(Color.Black)
             Dim XPos, YPos As Integer
@@ -187,8 +193,12 @@ Public Class PreviewClass
             ' Centers the text, e.g. a 200 wide box and 90 wide text gives XPos 55.
             XPos = CInt((mPictBox.Width - TextSize.Width) / 2)
             YPos = CInt((mPictBox.Height - newFont.Height) / 2)
-            newGraphics.DrawString("No Preview", newFont, New SolidBrush(Color.White), XPos, YPos)
+            newGraphics.DrawString("No Preview", newFont, Brushes.White, XPos, YPos)
+            newFont.Dispose()
+            newGraphics.Dispose()
         End If
         mPictBox.Image = mBitmap
+        If Not oldBitmap Is Nothing AndAlso Not oldBitmap Is mBitmap AndAlso Not oldBitmap Is mOriginalBitmap Then oldBitmap.Dispose()
+        If Not oldOriginal Is Nothing AndAlso Not oldOriginal Is mOriginalBitmap Then oldOriginal.Dispose()
     End Sub
 End Class
