@@ -34,6 +34,7 @@ Public Class ReportProblemForm
         ' succeeds.
         If f.ShowDialog = Windows.Forms.DialogResult.OK Then
             FileName = f.FileName
+            If IO.File.Exists(FileName) = True Then IO.File.Delete(FileName) 'remove old file so sections are not appended to it
             Result = CreateProblemReportFile(FileName, txtSubject.Text, txtDesc.Text)
             If Result <> 1 Then
                 HandleError(True, Nothing, "Could not create the debug file!", "ReportProblemForm.btnSave_Click")
