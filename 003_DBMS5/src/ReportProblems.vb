@@ -168,6 +168,7 @@ Module ReportProblems
         ' The report form is shown modally first. This dialog is hidden only after the report form
         ' closes, which ends ReportAProblem.
         sform.ShowDialog()
+        sform.Dispose()
         thisForm.Hide()
 
     End Sub
@@ -379,11 +380,11 @@ Module ReportProblems
                     DebugOutput("UpdateSite = " & UpdateSite)
                     Return True
                 Else
-                    HandleError(True, Nothing, "Unable to interpret initial Update page!", CStr(GetUpdateSiteInfo))
+                    HandleError(True, Nothing, "Unable to interpret initial Update page!", "GetUpdateSiteInfo")
                     Return False
                 End If
             Else
-                HandleError(False, Nothing, "Unable to find initial Update page!", CStr(GetUpdateSiteInfo))
+                HandleError(False, Nothing, "Unable to find initial Update page!", "GetUpdateSiteInfo")
                 Return False
             End If
         Catch ex As Exception
@@ -391,7 +392,7 @@ Module ReportProblems
             ErrStr &= "Make sure that you have a connection to the Internet.  If you have a connection, "
             ErrStr &= "you may wish to try again in at a later time, in case there was either a temporary loss of "
             ErrStr &= "connection to our server or our server was temporarily down for service."
-            HandleError(False, Nothing, ErrStr, CStr(GetUpdateSiteInfo))
+            HandleError(False, Nothing, ErrStr, "GetUpdateSiteInfo")
             Return False
         End Try
 
