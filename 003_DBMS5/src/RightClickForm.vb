@@ -136,7 +136,9 @@ Inherits System.Windows.Forms.Form
 
     Private Sub lstSelected_DragLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstSelected.DragLeave
         If DropLine.IsDrawn Then
-            lstSelected.CreateGraphics.DrawLine(New Pen(lstSelected.BackColor), DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+            Using g As Graphics = lstSelected.CreateGraphics, ErasePen As New Pen(lstSelected.BackColor)
+                g.DrawLine(ErasePen, DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+            End Using
             DropLine.IsDrawn = False
         End If
     End Sub
@@ -175,7 +177,16 @@ Inherits System.Windows.Forms.Form
             DragIndex = TempIndex
 
             If DropLine.IsDrawn Then
-                MyG.DrawLine(New Pen(lstSelected.BackColor), DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+                Using OldPen As New Pen(lstSelected.BackColor)
+                    MyG.DrawLine(OldPen, DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+                End Using
+                DropLine.IsDrawn = False
+            End If
+
+            'An empty list has no item to mark:
+            If lstSelected.Items.Count = 0 Then
+                MyG.Dispose()
+                Exit Sub
             End If
 
             'Draw New Line:
@@ -193,8 +204,9 @@ Inherits System.Windows.Forms.Form
                 DropLine.X2 = R.X + R.Width
                 DropLine.Y2 = R.Y
             End If
-            MyG.DrawLine(New Pen(Color.Red), DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
+            MyG.DrawLine(Pens.Red, DropLine.X, DropLine.Y, DropLine.X2, DropLine.Y2)
             DropLine.IsDrawn = True
+            MyG.Dispose()
 
         End If
     End Sub
@@ -207,6 +219,7 @@ Inherits System.Windows.Forms.Form
             DraggingFile = False
             TempPoint = lstSelected.PointToClient(New Point(e.X, e.Y))
             TempIndex = lstSelected.IndexFromPoint(TempPoint)
+            If TempIndex > 65000 Then TempIndex = -1
 
             If DroppedFrom Is lstALL Then
                 If TempIndex = -1 Or lstSelected.Items.Count = 0 Then
@@ -246,13 +259,14 @@ Inherits System.Windows.Forms.Form
                 End If
             End If
         Catch ex As Exception
+            Call HandleError(True, ex, "", "lstSelected_DragDrop")
         End Try
 
     End Sub
     Private Sub lstALL_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lstALL.DragDrop
         ' Dropping on lstALL only removes the item from the current menu; nothing is added to
         ' lstALL.
-        If DraggingFile = True And lstSelected.SelectedIndex >= 0 Then
+        If DraggingFile = True And DroppedFrom Is lstSelected And lstSelected.SelectedIndex >= 0 Then
             lstSelected.Items.Remove(lstSelected.Items(lstSelected.SelectedIndex))
 
             DraggingFile = False
@@ -273,7 +287,7 @@ Inherits System.Windows.Forms.Form
                 ' The icon is drawn at x=3 and the text at x=23, leaving room for the icon.
                 e.Graphics.DrawImage(frmMain.Ilist_Buttons.Images.Item(MenuItem.ImageIndex), 3, e.Bounds.Y)
             End If
-            e.Graphics.DrawString(MenuItem.DisplayStr, e.Font, New SolidBrush(Color.Black), 23, e.Bounds.Y + 2)
+            e.Graphics.DrawString(MenuItem.DisplayStr, e.Font, Brushes.Black, 23, e.Bounds.Y + 2)
 
             e.DrawFocusRectangle()
         Catch ex As Exception
@@ -283,8 +297,8 @@ Inherits System.Windows.Forms.Form
 
     Private Sub RightClickForm_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         ' The lists have no border of their own, so one is drawn 1 pixel outside each.
-        e.Graphics.DrawRectangle(New Pen(Color.CornflowerBlue), lstALL.Left - 1, lstALL.Top - 1, lstALL.Width + 1, lstALL.Height + 1)
-        e.Graphics.DrawRectangle(New Pen(Color.CornflowerBlue), lstSelected.Left - 1, lstSelected.Top - 1, lstSelected.Width + 1, lstSelected.Height + 1)
+        e.Graphics.DrawRectangle(Pens.CornflowerBlue, lstALL.Left - 1, lstALL.Top - 1, lstALL.Width + 1, lstALL.Height + 1)
+        e.Graphics.DrawRectangle(Pens.CornflowerBlue, lstSelected.Left - 1, lstSelected.Top - 1, lstSelected.Width + 1, lstSelected.Height + 1)
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
