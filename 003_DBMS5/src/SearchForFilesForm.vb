@@ -506,8 +506,8 @@ Public Class SearchForFilesForm
                 Marshal.FreeHGlobal(ThisPtr)
                 ThisFilename = Path.GetFileName(ThisPath)
                 oItem = New ListViewItem(ThisFilename)
-                ' The folder column is stored with a trailing backslash.
-                oItem.SubItems.Add(Path.GetDirectoryName(ThisPath) & "\")
+                ' The folder column is stored without a trailing backslash.
+                oItem.SubItems.Add(Path.GetDirectoryName(ThisPath).TrimEnd("\"c))
                 Me.ListView1.Items.Add(oItem)
         End Select
     End Sub
