@@ -61,7 +61,11 @@ Public Class SearchThreadClass
             End If
 
             ' The receiver gets one of TASK_COMPETED or TASK_ABORTED when the search ends.
-            PostMessage(MsgWindow.Handle, MSG_TYPE.TASK_COMPETED, 0, 0)
+            If mNeedToQuit Then
+                PostMessage(MsgWindow.Handle, MSG_TYPE.TASK_ABORTED, 0, 0)
+            Else
+                PostMessage(MsgWindow.Handle, MSG_TYPE.TASK_COMPETED, 0, 0)
+            End If
 
 
         Catch ex As Exception
@@ -75,6 +79,7 @@ Public Class SearchThreadClass
         Dim filenames As String()
         Dim Path As String
         Dim filename As String
+        If mNeedToQuit Then Exit Sub
         Try
             ' A folder that cannot be listed is skipped silently, together with its subfolders.
             filenames = System.IO.Directory.GetFiles(thisPath, Filter)
@@ -85,16 +90,24 @@ Public Class SearchThreadClass
         Console.WriteLine("The number of files matching " & Filter & "is {0}.", filenames.Length)
         ' wParam holds a pointer to an unmanaged ANSI copy of the text; the receiver must read it
         ' and release it with FreeHGlobal.
-        PostMessage(MsgWindow.Handle, MSG_TYPE.TASK_UPDATE, Runtime.InteropServices.Marshal.StringToHGlobalAnsi("Searching: " & thisPath).ToInt32, 0)
+        Dim updatePtr As IntPtr = Runtime.InteropServices.Marshal.StringToHGlobalAnsi("Searching: " & thisPath)
+        If PostMessage(MsgWindow.Handle, MSG_TYPE.TASK_UPDATE, updatePtr.ToInt32, 0) = 0 Then
+            Runtime.InteropServices.Marshal.FreeHGlobal(updatePtr)
+        End If
 
         For Each filename In filenames
-            PostMessage(MsgWindow.Handle, MSG_TYPE.TASK_ADDITEM, Runtime.InteropServices.Marshal.StringToHGlobalAnsi(filename).ToInt32, 0)
+            If mNeedToQuit Then Exit Sub
+            Dim itemPtr As IntPtr = Runtime.InteropServices.Marshal.StringToHGlobalAnsi(filename)
+            If PostMessage(MsgWindow.Handle, MSG_TYPE.TASK_ADDITEM, itemPtr.ToInt32, 0) = 0 Then
+                Runtime.InteropServices.Marshal.FreeHGlobal(itemPtr)
+            End If
         Next
 
         ' Depth first: a folder's own files are posted before its subfolders are searched. An
         ' error here ends the whole search as aborted.
         Dim folderNames As String() = System.IO.Directory.GetDirectories(thisPath)
         For Each Path In folderNames
+            If mNeedToQuit Then Exit Sub
             Console.WriteLine(Path)
             GetFilesFromThisPath(ThisList, Path, Filter)
         Next
