@@ -87,6 +87,7 @@ Public Class SelectFromListForm
     ''' Double-click accepts the dialog like OK.
     ''' </summary>
     Private Sub ListBox1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBox1.DoubleClick
+        If ListBox1.SelectedIndex < 0 AndAlso Not mAllowOKButtonWithoutSelection Then Exit Sub
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Hide()
     End Sub
