@@ -18,6 +18,9 @@ Public Class SoundClass
     Public Const SND_MEMORY As Int32 = &H4
 
     Declare Function PlaySound Lib "winmm.dll" Alias "PlaySound" (ByVal data As Byte(), ByVal hMod As IntPtr, ByVal dwFlags As Int32) As Boolean
+
+    ' Keeps the sound image of the current asynchronous playback fixed in memory until the next call replaces it.
+    Private Shared pinnedSound As GCHandle
     ' Flags for PlaySound()
 
     Shared Sub PlayWavResource(ByVal wav As String, Optional ByVal Synchronous As Boolean = False)
@@ -50,9 +53,14 @@ Public Class SoundClass
 
             If Synchronous Then
                 PlaySound(fileBytes, IntPtr.Zero, SoundClass.SND_MEMORY Or SoundClass.SND_SYNC)
+                If pinnedSound.IsAllocated Then pinnedSound.Free()
             Else
+                Dim handle As GCHandle = GCHandle.Alloc(fileBytes, GCHandleType.Pinned)
                 PlaySound(fileBytes, IntPtr.Zero, SoundClass.SND_MEMORY Or SoundClass.SND_ASYNC)
+                If pinnedSound.IsAllocated Then pinnedSound.Free()
+                pinnedSound = handle
             End If
+            s.Dispose()
         End If
     End Sub
 
