@@ -27,6 +27,7 @@ Public Class StartupForm
         Catch secEx
             MessageBox.Show("Your .NET Framework permissions will need to be adjusted before you can run this application." & vbNewLine & vbNewLine & "Please see your administrator to set these permisions.")
             Me.Close()
+            Exit Sub
         Catch ex As Exception
             MsgBox("StartupForm_Load: " & ex.Message)
         End Try
