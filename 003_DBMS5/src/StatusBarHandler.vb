@@ -38,14 +38,17 @@ Public Class StatusBarHandler
       Dim emptyBMP As New Bitmap(12, 12, Imaging.PixelFormat.Format24bppRgb)
       Dim gra As Graphics = Graphics.FromImage(emptyBMP)
       gra.Clear(Color.White)
+      gra.Dispose()
       iList.Images.Add(emptyBMP)
       Dim greenBMP As New Bitmap(12, 12, Imaging.PixelFormat.Format24bppRgb)
       Dim gra1 As Graphics = Graphics.FromImage(greenBMP)
       gra1.Clear(Color.Green)
+      gra1.Dispose()
       iList.Images.Add(greenBMP)
       Dim redBMP As New Bitmap(12, 12, Imaging.PixelFormat.Format24bppRgb)
       Dim gra2 As Graphics = Graphics.FromImage(redBMP)
       gra2.Clear(Color.Red)
+      gra2.Dispose()
       iList.Images.Add(redBMP)
 
       mStatusBar.Images = iList
