@@ -34,9 +34,10 @@ Public Class TimerClass
   End Property
 
   Public Sub ThreadStart()
-    ' Due time 0 fires at once; the 1000 ms period never repeats because the callback disposes the
-    ' timer.
-    myTimer = New Threading.Timer(AddressOf TimerCB, Nothing, 0, 1000)
+    ' The timer is created stopped and stored before it starts. Due time 0 then fires at once; the
+    ' 1000 ms period never repeats because the callback disposes the timer.
+    myTimer = New Threading.Timer(AddressOf TimerCB, Nothing, Threading.Timeout.Infinite, 1000)
+    myTimer.Change(0, 1000)
   End Sub
 
   ' When the timer fires, this Sub is called.
