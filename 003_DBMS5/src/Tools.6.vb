@@ -673,6 +673,8 @@ Partial Module Tools
             G.DrawLine(Pen_Renamed, 0, yPos, bitMap.Width, yPos)
             yPos = yPos + 1
         Next I
+        Pen_Renamed.Dispose()
+        G.Dispose()
         GetLineThicknessBitmap = bitMap
     End Function
 
