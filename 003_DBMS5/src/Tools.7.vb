@@ -32,7 +32,7 @@ Module Tools
     ''' <summary>
     ''' Index whose path the tooltip currently shows; -1 when the pointer is over no item.
     ''' </summary>
-    Private mLastListIndex As Integer
+    Private mLastListIndex As Integer = -1
 
     ''' <summary>
     ''' Builds a 14x12 swatch filled with the colour and outlined in black. A ColorNum below 0 gives
@@ -43,6 +43,8 @@ Module Tools
         Dim g As Graphics = Graphics.FromImage(ColorBmp)
         'Return a null bitmap if color number is -1
         If ColorNum < 0 Then
+            g.Dispose()
+            ColorBmp.Dispose()
             Return Nothing
         End If
         'If no string was passed in, get the color info
@@ -58,7 +60,10 @@ Module Tools
         'Clear the graphic to the background color
         g.Clear(CurColor)
         'and Draw a box around it
-        g.DrawRectangle(New Pen(Color.Black), 0, 0, ColorBmp.Width - 1, ColorBmp.Height - 1)
+        Using BorderPen As New Pen(Color.Black)
+            g.DrawRectangle(BorderPen, 0, 0, ColorBmp.Width - 1, ColorBmp.Height - 1)
+        End Using
+        g.Dispose()
         Return (ColorBmp)
     End Function
 
@@ -90,6 +95,7 @@ Module Tools
     '***********************************************************
     Public Sub LinkHistory_Clicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim lb As ListBox = CType(sender, ListBox)
+        If lb.SelectedIndex < 0 Then Exit Sub
         Dim TheItem As String = lb.Items.Item(lb.SelectedIndex).ToString
         If TheItem = "" Then Exit Sub
         ' The engine counts from the other end of the list. With 5 items, index 0 sends 4 and
