@@ -38,7 +38,7 @@ Partial Module Tools
             If gVars.UseNavPanel AndAlso (DirPanel.NumSelectedFiles > 0) Then
                 Dim sel As String() = DirPanel.SelectedFiles
                 If sel.Length > 0 Then
-                    If LCase(Path.GetExtension(sel(1))) = ".pdf" Then
+                    If LCase(Path.GetExtension(sel(0))) = ".pdf" Then
                         Return False
                     Else
                         IsPrintable = True
