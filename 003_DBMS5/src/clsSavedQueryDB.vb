@@ -378,6 +378,7 @@ ContinueProcess:
             ' Resize uses every control created above, so the handler is attached only after they
             ' exist.
             AddHandler mpnlContainer.SizeChanged, AddressOf mpnlContainer_SizeChanged
+            Resize()
 
             HasBeenInitialized = True
 
