@@ -23,6 +23,7 @@ Public Class frmBackgroundColor
                 End If
             End If
             Frm.Close()
+            Frm.Dispose()
         Catch ex As Exception
             HandleError(True, ex, "", "btnAdd_Click")
         End Try
@@ -58,14 +59,16 @@ Public Class frmBackgroundColor
             Dim hm As Integer
             e.DrawBackground()
             Dim f As Font = e.Font
-            e.Graphics.DrawString(BG.Extension, f, New SolidBrush(e.ForeColor), e.Bounds.X + 1, e.Bounds.Y + 2) 'text
-            e.Graphics.DrawString(BG.ColorString, f, New SolidBrush(e.ForeColor), e.Bounds.X + 100, e.Bounds.Y + 2) 'text
-            ' Centres the 12-pixel swatch vertically, e.g. a 16-pixel row gives an offset of 2.
-            hm = (e.Bounds.Height - 12) / 2
-            ' The swatch x position is fixed at 80, between the extension text and the colour name
-            ' drawn at X + 100.
-            e.Graphics.FillRectangle(New SolidBrush(BG.Color), 80, e.Bounds.Y + hm, 12, 12) 'color
-            e.Graphics.DrawRectangle(New Pen(Color.Black), 80, e.Bounds.Y + hm, 12, 12) 'color outline
+            Using fb As New SolidBrush(e.ForeColor), cb As New SolidBrush(BG.Color), p As New Pen(Color.Black)
+                e.Graphics.DrawString(BG.Extension, f, fb, e.Bounds.X + 1, e.Bounds.Y + 2) 'text
+                e.Graphics.DrawString(BG.ColorString, f, fb, e.Bounds.X + 100, e.Bounds.Y + 2) 'text
+                ' Centres the 12-pixel swatch vertically, e.g. a 16-pixel row gives an offset of 2.
+                hm = (e.Bounds.Height - 12) / 2
+                ' The swatch x position is fixed at 80, between the extension text and the colour name
+                ' drawn at X + 100.
+                e.Graphics.FillRectangle(cb, 80, e.Bounds.Y + hm, 12, 12) 'color
+                e.Graphics.DrawRectangle(p, 80, e.Bounds.Y + hm, 12, 12) 'color outline
+            End Using
             e.DrawFocusRectangle()
         Catch ex As Exception
             HandleError(True, ex, "", "ListBox1_DrawItem")
@@ -106,13 +109,13 @@ Public Class frmBackgroundColor
             Frm.CurrentColorIndex = BGX.ColorIndex
             Frm.CurrentColor = BGX.Color
             If Frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                ' The selected item object is changed in place, and Refresh redraws it with the
-                ' new colour.
-                BGX.ColorIndex = Frm.CurrentColorIndex
-                BGX.Color = Frm.CurrentColor
+                ' The selected item is replaced by a new object with the new colour, and Refresh
+                ' redraws it.
+                ListBox1.Items(ListBox1.SelectedIndex) = New BG_Exception(BGX.Extension, Frm.CurrentColorIndex, Frm.CurrentColor)
                 ListBox1.Refresh()
             End If
             Frm.Close()
+            Frm.Dispose()
         End If
     End Sub
 
