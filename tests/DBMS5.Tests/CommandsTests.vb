@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>Command line, SmartGroups and tool states (issue 10, the parts that run without the viewer).</summary>
+''' <summary>Command line, SmartGroups and tool states (the parts that run without the viewer).</summary>
 Public Class CommandsTests
 
     Public Sub New()

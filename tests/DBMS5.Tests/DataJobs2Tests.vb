@@ -5,7 +5,7 @@ Imports Mono.Data.Sqlite
 
 ''' <summary>
 ''' DBMS5's data jobs, part 2: saved queries, text import and export, lookups, the Quick Report, the
-''' old lookup file's conversion; and the mends of issue 9 (9 to 13) on their paths.
+''' old lookup file's conversion, with the cases where they once went wrong.
 ''' </summary>
 Public Class DataJobs2Tests
 
@@ -144,8 +144,8 @@ Public Class DataJobs2Tests
         Assert.Equal("floorplan.dwg", CStr(Assert.Single(Table.DefaultView.Cast(Of DataRowView))("FileName")))
     End Sub
 
-    ' Quick Report from the Data menu on the open table: all fields, sorted on Title (issue 9.10:
-    ' the sort chosen in the form reaches the report), up to the print dialog; the report it
+    ' Quick Report from the Data menu on the open table: all fields, sorted on Title (the
+    ' sort chosen in the form reaches the report), up to the print dialog; the report it
     ' holds prints the six records on one page, in Title order.
     <Fact>
     Public Sub QuickReportPrintsTheViewSortedOnTheChosenField()
@@ -157,7 +157,7 @@ Public Class DataJobs2Tests
         Assert.Single(PagesOf(Report))
     End Sub
 
-    ' Issue 9.9: columns run to the right margin, not one left margin short of it.
+    ' Columns run to the right margin, not one left margin short of it.
     <Fact>
     Public Sub QuickReportColumnsRunToTheRightMargin()
         OpenDemoTable()
@@ -188,7 +188,7 @@ Public Class DataJobs2Tests
         Assert.Equal("TITLEBLOCK", CStr(Map.Rows.Cast(Of DataRow).Single()("Block_Name")))
     End Sub
 
-    ' Issue 9.11: a text field of unknown length (MaxLength -1: a column of the table's SQL that
+    ' A text field of unknown length (MaxLength -1: a column of the table's SQL that
     ' the table's schema does not list) takes a default in the lookup editor.
     <Fact>
     Public Sub LookupEditorTakesADefaultForAFieldOfUnknownLength()
@@ -208,7 +208,7 @@ Public Class DataJobs2Tests
         Assert.Equal("Plan", Info.DefaultValue)
     End Sub
 
-    ' Issue 9.12: the view map edited is the one of the table given, not of the current table.
+    ' The view map edited is the one of the table given, not of the current table.
     <Fact>
     Public Sub EditViewMapChangesTheTableGiven()
         Dim Current As DataTable = OpenDemoTable()
@@ -232,7 +232,7 @@ Public Class DataJobs2Tests
         Assert.Equal("Title", ViewMapOf(Reopened.OpenTable("FastLook", True)).FileNameField)
     End Sub
 
-    ' Issue 9.13: a file whose name is too long for the file-name field adds no record.
+    ' A file whose name is too long for the file-name field adds no record.
     <Fact>
     Public Sub FileWithTooLongANameAddsNoRecord()
         Dim Table As DataTable = OpenDemoTable()

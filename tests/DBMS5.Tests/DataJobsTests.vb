@@ -158,7 +158,7 @@ Public Class DataJobsTests
         Assert.Equal(6L, Sql(CurDb.DataFile, "SELECT COUNT(*) FROM [FastLook] WHERE [Revision] = 'Z'"))
     End Sub
 
-    ' Issue 9.4: the field set is the one the search filtered on, so rows leave the view as they change.
+    ' The field set is the one the search filtered on, so rows leave the view as they change.
     <Fact>
     Public Sub GroupUpdateOfTheSearchedFieldReachesEverySearchedRow()
         OpenDemoTable()
@@ -170,7 +170,7 @@ Public Class DataJobsTests
         Assert.Equal(0L, Sql(CurDb.DataFile, "SELECT COUNT(*) FROM [FastLook] WHERE [DrawnBy] = 'JM'"))
     End Sub
 
-    ' Issue 9.1: rows added in the grid and saved with the tabular Save keep the keys the file gave them.
+    ' Rows added in the grid and saved with the tabular Save keep the keys the file gave them.
     <Fact>
     Public Sub TabularSaveKeepsTheNewKeysInTheTable()
         OpenDemoTable()
@@ -185,7 +185,7 @@ Public Class DataJobsTests
         Assert.Equal("Gate", Sql(CurDb.DataFile, "SELECT [Title] FROM [FastLook] WHERE [ID] = 7"))
     End Sub
 
-    ' Issue 9.2: new records go to the New Records tab even when other tabs follow it.
+    ' New records go to the New Records tab even when other tabs follow it.
     <Fact>
     Public Sub NewRecordsGoToTheNewRecordsTab()
         OpenDemoTable()
@@ -201,7 +201,7 @@ Public Class DataJobsTests
         Assert.False(CType(Selected.Tag, DataGridClass).AllowAdd)
     End Sub
 
-    ' Issue 9.3: a table name read from a query that has no Where keeps its last letter.
+    ' A table name read from a query that has no Where keeps its last letter.
     ' (Its one caller, OpenThisTable, is joined to the host; see the class note.)
     <Fact>
     Public Sub TableNameFromAQueryWithoutWhereIsWhole()
@@ -223,7 +223,7 @@ Public Class DataJobsTests
         Assert.Equal({4, 6}, Grid.DataView.Cast(Of DataRowView).Select(Function(r) CInt(r("ID"))).OrderBy(Function(i) i))
     End Sub
 
-    ' Issue 9.7: "true" in a Yes/No field finds the rows that are true.
+    ' "true" in a Yes/No field finds the rows that are true.
     <Fact>
     Public Sub SearchForTrueFindsTheTrueRows()
         OpenDemoTable(Prepare:=Sub(File) Sql(File, "ALTER TABLE [FastLook] ADD COLUMN [Approved] BIT; UPDATE [FastLook] SET [Approved] = [ID] % 2"))
@@ -233,7 +233,7 @@ Public Class DataJobsTests
         Assert.Equal({1, 3, 5}, Grid.DataView.Cast(Of DataRowView).Select(Function(r) CInt(r("ID"))).OrderBy(Function(i) i))
     End Sub
 
-    ' Issue 9.8: a range with only an upper bound, for a number and for a date.
+    ' A range with only an upper bound, for a number and for a date.
     <Fact>
     Public Sub SearchRangesWithOnlyAnUpperBound()
         OpenDemoTable()
