@@ -23,7 +23,7 @@ Partial Public Interface FastLookAPI_Interface
 
     ''' <summary>
     ''' Property indexes for GetRedEntityProperties and SetRedEntityProperties, the numbers
-    ''' Tools.6.vb passes (it sets the layer as 9 and reads it as 0).
+    ''' Tools.ToolCombos.vb passes (it sets the layer as 9 and reads it as 0).
     ''' </summary>
     Enum REDENTPROP
         LAYER = 0
@@ -256,7 +256,7 @@ Public Enum FLCMDS
 End Enum
 
 ''' <summary>
-''' SetFLConfig index for the PCP/CTB settings, the 25 OptionsDialog.7.vb sends.
+''' SetFLConfig index for the PCP/CTB settings, the 25 OptionsDialog.PrintRedlineLinkOptions.vb sends.
 ''' </summary>
 Public Enum CHANNEL_CONFIG
     SET_PCP_OPTIONS = 25
