@@ -958,9 +958,9 @@ Public Class GroupsClass
                 ' Selecting the placeholder asks for a new group instead of listing files.
                 If lvMain.SelectedItems(0).Tag Is "|New" Then
                     If flPerm.GroupsOK Then
-                        Dim s1 As String = ""
-                        Dim s2 As String = ""
-                        CreateAGroup(s1, s2, False)
+                        Dim GroupName As String = ""
+                        Dim GroupFile As String = ""
+                        CreateAGroup(GroupName, GroupFile, False)
                     Else
                         MsgboxA("You do not have permissions to create groups!")
                     End If

@@ -29,14 +29,14 @@ Public Class GroupsForm
         ' New Group does nothing unless Tag is "Groups".
         Select Case CStr(Me.Tag)
             Case "Groups"
-                Dim sTitle As String = "", sGuid As String = ""
-                If GroupsObj.CreateAGroup(sTitle, sGuid, False) Then
+                Dim sTitle As String = "", sFile As String = ""
+                If GroupsObj.CreateAGroup(sTitle, sFile, False) Then
                     If ListView1.Items(0).Tag Is "|New" Then ListView1.Items.Clear()
                     Dim lvi As New ListViewItem
                     lvi.ImageIndex = 2
                     lvi.Text = sTitle
-                    ' The item Tag holds the group's guid, and its text holds the title.
-                    lvi.Tag = sGuid
+                    ' The item Tag holds the group's file, and its text holds the title.
+                    lvi.Tag = sFile
                     ' Clearing first leaves the new group as the only selected item.
                     ListView1.SelectedItems.Clear()
                     lvi.Selected = True

@@ -565,7 +565,7 @@ Partial Module Tools
         Dim WorldY2 As Double
         Dim sb As System.Text.StringBuilder
         Dim j As Integer = 0
-        Dim WindowWidth_Renamed As Integer
+        Dim WindowPixelWidth As Integer
         If gVars.RedlineEditIsOn = True Then
             DebugOutput("in FillLineWidthCombo")
             Try
@@ -580,9 +580,9 @@ Partial Module Tools
                 DebugOutput("UnitsPerPixel: " & CStr(UnitsPerPixel))
                 ' A zero-width view leaves the existing list unchanged.
                 If UnitsPerPixel = 0 Then Exit Sub
-                WindowWidth_Renamed = FL_Wind_Collection.WindowWidth(gChannel)
+                WindowPixelWidth = FL_Wind_Collection.WindowWidth(gChannel)
                 ' Example: a view 100 units wide in a 1000 pixel window gives 0.1 units per pixel.
-                UnitsPerPixel = UnitsPerPixel / WindowWidth_Renamed
+                UnitsPerPixel = UnitsPerPixel / WindowPixelWidth
                 bItem.Items.Clear()
                 bItem.DropDownStyle = ComboBoxStyle.DropDown
 

@@ -657,8 +657,8 @@ Partial Module Tools
     Public Function GetLineThicknessBitmap(ByVal Thickness As Byte) As Bitmap
         Dim bitMap As New Bitmap(16, 12, Imaging.PixelFormat.Format16bppRgb565)
         Dim G As Graphics = Graphics.FromImage(bitMap)
-        Dim Pen_Renamed As Pen
-        Pen_Renamed = New Pen(Color.Black)
+        Dim LinePen As Pen
+        LinePen = New Pen(Color.Black)
         G.Clear(Color.White)
 
         Dim I As Integer
@@ -670,10 +670,10 @@ Partial Module Tools
             yPos = CInt((bitMap.Height - Thickness) / 2)
         End If
         For I = 1 To Thickness
-            G.DrawLine(Pen_Renamed, 0, yPos, bitMap.Width, yPos)
+            G.DrawLine(LinePen, 0, yPos, bitMap.Width, yPos)
             yPos = yPos + 1
         Next I
-        Pen_Renamed.Dispose()
+        LinePen.Dispose()
         G.Dispose()
         GetLineThicknessBitmap = bitMap
     End Function
