@@ -371,9 +371,9 @@ Public Class FLAPI_15
   Private Declare Function DeleteObject Lib "gdi32.dll" (ByVal hObject As IntPtr) As Integer
   Private Declare Unicode Function GetTempFileName Lib "kernel32.dll" (ByVal lpszPath As String, ByVal lpPrefixString As String, ByVal wUnique As Integer, ByVal lpTempFileName As System.Text.StringBuilder) As Integer
 
-  Private Declare Unicode Function GlobalAddAtom Lib "kernel32.dll" (ByVal lpString As String) As UShort
-  Private Declare Function GlobalDeleteAtom Lib "kernel32.dll" (ByVal nAtom As UShort) As UShort
-  Private Declare Unicode Function GlobalGetAtomName Lib "kernel32.dll" (ByVal nAtom As UShort, ByVal lpBuffer As System.Text.StringBuilder, ByVal nSize As Integer) As Integer
+  Private Declare Unicode Function GlobalAddAtom Lib "kernel32.dll" (ByVal lpString As String) As Short
+  Private Declare Function GlobalDeleteAtom Lib "kernel32.dll" (ByVal nAtom As Short) As Short
+  Private Declare Unicode Function GlobalGetAtomName Lib "kernel32.dll" (ByVal nAtom As Short, ByVal lpBuffer As System.Text.StringBuilder, ByVal nSize As Integer) As Integer
   Private Declare Unicode Function FindWindow Lib "user32.dll" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
   Private Declare Unicode Function SendMessage Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As Integer
   Private Declare Unicode Function PostMessage Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As Integer
@@ -2748,20 +2748,20 @@ Public Class FLAPI_15
   End Function
 
   Public Function GlobalAddAtom_A(ByVal lpString As String) As Short
-    ' Converts the UShort from the native call to Short.
-    Return System.BitConverter.ToInt16(System.BitConverter.GetBytes(GlobalAddAtom(lpString)), 0)
+    ' The native ATOM is 16 bits, taken as Short bit for bit, so atoms from 0xC000 up are negative.
+    Return GlobalAddAtom(lpString)
   End Function
   Private Function FastLookAPI_Interface_GlobalAddAtom(ByVal lpString As String) As Short Implements FastLookAPI_Interface.GlobalAddAtom
     Return GlobalAddAtom_A(lpString)
   End Function
   Public Function GlobalDeleteAtom_A(ByVal nAtom As Short) As Short
-    Return System.BitConverter.ToInt16(System.BitConverter.GetBytes(GlobalDeleteAtom(System.BitConverter.ToUInt16(System.BitConverter.GetBytes(nAtom), 0))), 0)
+    Return GlobalDeleteAtom(nAtom)
   End Function
   Private Function FastLookAPI_Interface_GlobalDeleteAtom(ByVal nAtom As Short) As Short Implements FastLookAPI_Interface.GlobalDeleteAtom
     Return GlobalDeleteAtom_A(nAtom)
   End Function
   Public Function GlobalGetAtomName_A(ByVal nAtom As Short, ByVal lpBuffer As System.Text.StringBuilder, ByVal nSize As Integer) As Integer
-    Return GlobalGetAtomName(System.BitConverter.ToUInt16(System.BitConverter.GetBytes(nAtom), 0), lpBuffer, nSize)
+    Return GlobalGetAtomName(nAtom, lpBuffer, nSize)
   End Function
   Private Function FastLookAPI_Interface_GlobalGetAtomName(ByVal nAtom As Short, ByVal lpBuffer As System.Text.StringBuilder, ByVal nSize As Integer) As Integer Implements FastLookAPI_Interface.GlobalGetAtomName
     Return GlobalGetAtomName_A(nAtom, lpBuffer, nSize)
