@@ -223,11 +223,7 @@ Public Class GroupsClass
         End If
         GroupFile = mGroupsDir & GroupName & ".flg"
 
-        If Not CreateThisGroup(GroupName, SelectGroup) Then Return False
-        For Each lvItem As ListViewItem In mGroupsList.Items
-            If lvItem.Text = GroupName Then GroupFile = CStr(lvItem.Tag)
-        Next
-        Return True
+        Return CreateThisGroup(GroupName, GroupFile, SelectGroup)
 
     End Function
     Public Sub PrintGroupFile(ByVal ChannelNo As Integer, ByVal GroupFile As String, ByVal UseDialog As Integer)
@@ -453,12 +449,12 @@ Public Class GroupsClass
         End Try
     End Sub
     ''' <summary>
-    ''' Creates the group file with only its name line and adds it to the list.
+    ''' Creates the group file with only its name line and adds it to the list; GroupFile gives back
+    ''' the file written, which may carry a number.
     ''' </summary>
-    Private Function CreateThisGroup(ByVal GroupName As String, Optional ByVal SelectGroup As Boolean = False) As Boolean
+    Private Function CreateThisGroup(ByVal GroupName As String, ByRef GroupFile As String, Optional ByVal SelectGroup As Boolean = False) As Boolean
         Dim fs As FileStream = Nothing
         Dim sw As StreamWriter = Nothing
-        Dim GroupFile As String
 
         If GroupName = "" Then Return False
         If GroupNameExists(GroupName) Then
