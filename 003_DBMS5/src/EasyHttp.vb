@@ -37,7 +37,10 @@ Public Class EasyHttp
                 DebugOutput("before WebRequest.Create")
                 req = CType(WebRequest.Create(URL), HttpWebRequest)
                 req.Method = "POST"
-                req.ContentLength = PostData.Length
+                ' Content-Type is a header, so it is set before the body is written, and the
+                ' length counts the bytes the writer sends (UTF-8), not the characters.
+                If ContentType <> "" Then req.ContentType = ContentType
+                req.ContentLength = System.Text.Encoding.UTF8.GetByteCount(PostData)
 
                 writer = New StreamWriter(req.GetRequestStream)
                 writer.Write(PostData)
@@ -76,6 +79,8 @@ Public Class EasyHttp
             RetVal = True
 
         Catch ex As WebException
+            ' An error status still has a response; closing it frees its connection.
+            If ex.Response IsNot Nothing Then ex.Response.Close()
             Return False
         Finally
             If reader IsNot Nothing Then
