@@ -126,7 +126,7 @@ Public Class FLAPI_14
     Private Declare Function GetNextEntity Lib "fleng32.dll" (ByVal Channel As Integer) As Integer
     Private Declare Function GetNextEntityInRect Lib "fleng32.dll" (ByVal Channel As Integer) As Integer
     Private Declare Function GetNextEntityData Lib "fleng32.dll" (ByVal Channel As Integer, ByVal Tag As StringBuilder, ByVal Value As StringBuilder) As Integer
-    Private Declare Function GetNextEntityInfo Lib "fleng32.dll" (ByVal Channel As Integer, ByVal Tag As String, ByVal Value As String) As Integer
+    Private Declare Function GetNextEntityInfo Lib "fleng32.dll" (ByVal Channel As Integer, ByVal Tag As StringBuilder, ByVal Value As StringBuilder) As Integer
     Private Declare Function GetNextLayerConfigName Lib "fleng32.dll" (ByVal Channel As Integer, ByVal LayerConfigName As StringBuilder) As Integer
     Private Declare Function GetNextLayerName Lib "fleng32.dll" (ByVal Channel As Integer, ByVal LayerName As StringBuilder) As Integer
     Private Declare Function GetNextLayoutName Lib "fleng32.dll" (ByVal Channel As Integer, ByVal LayoutName As StringBuilder) As Integer
@@ -1086,10 +1086,10 @@ Public Class FLAPI_14
     Private Function FastLookAPI_Interface_GetNextEntityData(Channel As Integer, Tag As StringBuilder, Value As StringBuilder) As Integer Implements FastLookAPI_Interface.GetNextEntityData
         Return GetNextEntityData_A(Channel, Tag, Value)
     End Function
-    Public Function GetNextEntityInfo_A(Channel As Integer, Tag As String, Value As String) As Integer
+    Public Function GetNextEntityInfo_A(Channel As Integer, Tag As StringBuilder, Value As StringBuilder) As Integer
         Return GetNextEntityInfo(Channel, Tag, Value)
     End Function
-    Private Function FastLookAPI_Interface_GetNextEntityInfo(Channel As Integer, Tag As String, Value As String) As Integer Implements FastLookAPI_Interface.GetNextEntityInfo
+    Private Function FastLookAPI_Interface_GetNextEntityInfo(Channel As Integer, Tag As StringBuilder, Value As StringBuilder) As Integer Implements FastLookAPI_Interface.GetNextEntityInfo
         Return GetNextEntityInfo_A(Channel, Tag, Value)
     End Function
     Public Function GetNextEntityInRect_A(Channel As Integer) As Integer

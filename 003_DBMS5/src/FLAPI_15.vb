@@ -181,7 +181,7 @@ Public Class FLAPI_15
   Private Declare Unicode Function GetNextEntity Lib "fleng32.dll" (ByVal Channel As Integer) As Integer
   Private Declare Unicode Function GetNextEntityInRect Lib "fleng32.dll" (ByVal Channel As Integer) As Integer
   Private Declare Unicode Function GetNextEntityData Lib "fleng32.dll" (ByVal Channel As Integer, ByVal Tag As System.Text.StringBuilder, ByVal Value As System.Text.StringBuilder) As Integer
-  Private Declare Unicode Function GetNextEntityInfo Lib "fleng32.dll" (ByVal Channel As Integer, ByVal Tag As String, ByVal Value As String) As Integer
+  Private Declare Unicode Function GetNextEntityInfo Lib "fleng32.dll" (ByVal Channel As Integer, ByVal Tag As System.Text.StringBuilder, ByVal Value As System.Text.StringBuilder) As Integer
   Private Declare Unicode Function GetNextLayerConfigName Lib "fleng32.dll" (ByVal Channel As Integer, ByVal LayerConfigName As System.Text.StringBuilder) As Integer
   Private Declare Unicode Function GetNextLayerName Lib "fleng32.dll" (ByVal Channel As Integer, ByVal LayerName As System.Text.StringBuilder) As Integer
   Private Declare Unicode Function GetNextLayoutName Lib "fleng32.dll" (ByVal Channel As Integer, ByVal LayoutName As System.Text.StringBuilder) As Integer
@@ -1467,10 +1467,10 @@ Public Class FLAPI_15
   Private Function FastLookAPI_Interface_GetNextEntityData(ByVal Channel As Integer, ByVal Tag As System.Text.StringBuilder, ByVal Value As System.Text.StringBuilder) As Integer Implements FastLookAPI_Interface.GetNextEntityData
     Return GetNextEntityData_A(Channel, Tag, Value)
   End Function
-  Public Function GetNextEntityInfo_A(ByVal Channel As Integer, ByVal Tag As String, ByVal Value As String) As Integer
+  Public Function GetNextEntityInfo_A(ByVal Channel As Integer, ByVal Tag As System.Text.StringBuilder, ByVal Value As System.Text.StringBuilder) As Integer
     Return GetNextEntityInfo(Channel, Tag, Value)
   End Function
-  Private Function FastLookAPI_Interface_GetNextEntityInfo(ByVal Channel As Integer, ByVal Tag As String, ByVal Value As String) As Integer Implements FastLookAPI_Interface.GetNextEntityInfo
+  Private Function FastLookAPI_Interface_GetNextEntityInfo(ByVal Channel As Integer, ByVal Tag As System.Text.StringBuilder, ByVal Value As System.Text.StringBuilder) As Integer Implements FastLookAPI_Interface.GetNextEntityInfo
     Return GetNextEntityInfo_A(Channel, Tag, Value)
   End Function
   ''' <summary>

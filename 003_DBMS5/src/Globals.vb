@@ -320,7 +320,7 @@ Public Interface FastLookAPI_Interface
     Function GetEntityInfoByTag(ByVal Channel As Integer, ByVal Tag As String, ByVal Value As StringBuilder) As Integer
     Function GetEntityDataByTag(ByVal Channel As Integer, ByVal Tag As String, ByVal Value As StringBuilder) As Integer
     Function GetFirstEntityInfo(ByVal Channel As Integer, ByVal Tag As StringBuilder, ByVal Value As StringBuilder) As Integer
-    Function GetNextEntityInfo(ByVal Channel As Integer, ByVal Tag As String, ByVal Value As String) As Integer
+    Function GetNextEntityInfo(ByVal Channel As Integer, ByVal Tag As StringBuilder, ByVal Value As StringBuilder) As Integer
     Function SaveCurrentLayerConfig(ByVal Channel As Integer, ByVal ConfigName As String) As Integer
     Function GetFirstLayerConfigName(ByVal Channel As Integer, ByVal LayerConfigName As StringBuilder) As Integer
     Function GetNextLayerConfigName(ByVal Channel As Integer, ByVal LayerConfigName As StringBuilder) As Integer
