@@ -535,8 +535,12 @@ Public Class DBMS_AttributeClass
             If mlstAttributes.SelectedIndex > -1 Then
                 mlstAttributes.Items.Remove(mlstAttributes.SelectedItem)
                 ' The remaining attributes are rejoined with ";" in list order, e.g. "TAG1;TAG2",
-                ' and written to the selected block's row.
-                thisRow = CType(mlstBlocks.SelectedItem, ROW_ITEM).Row
+                ' and written to the selected block's row, or in IDW mode to mlstAttributes.Tag.
+                If mMapType = FILE_TYPE.IDW Then
+                    thisRow = CType(mlstAttributes.Tag, DataRow)
+                Else
+                    thisRow = CType(mlstBlocks.SelectedItem, ROW_ITEM).Row
+                End If
                 If Not thisRow Is Nothing Then
                     attrString = ""
                     For Each attr As String In mlstAttributes.Items
@@ -1114,6 +1118,7 @@ Public Class DBMS_AttributeClass
         Try
             'Clear out the form's controls...
             mlstBlocks.Items.Clear()
+            mgrpBlocks.Enabled = True
             mgrpAttributes.Enabled = False
             mbtnRemoveBlock.Enabled = False
             mbtnAddAttr.Enabled = False
@@ -1150,6 +1155,7 @@ Public Class DBMS_AttributeClass
             mbtnAddAttr.Enabled = True
             mbtnRemoveAttr.Enabled = False
             mlstAttributes.Items.Clear()
+            mlstAttributes.Tag = Nothing
             mgrpSeparator.Enabled = False
 
             mlstBlocks.Tag = FieldName
@@ -1344,6 +1350,7 @@ Public Class DBMS_AttributeClass
                         End If
                         Exit Do
                     Else
+                        textSB.Length = 0
                         entryType = DBMS_Main.FLAPI.GetNextBlockInsert(gChannel, textSB)
                     End If
                 Loop
@@ -1500,10 +1507,16 @@ Public Class DBMS_AttributeClass
                                             FieldInfo.AttrMapInfo(numAttrMaps).FileType = FILE_TYPE.IDW
                                             FieldInfo.AttrMapInfo(numAttrMaps).AttributeTags = fileString.Split(CChar(";"))
                                             If dRow.Item("Separator") IsNot DBNull.Value Then
-                                                ' IDW separators are kept exactly as stored, with no
-                                                ' Chr( decoding, and FillRowWithIDWAttributes places
-                                                ' this text as is between values.
-                                                FieldInfo.AttrMapInfo(numAttrMaps).Separator = CStr(dRow.Item("Separator"))
+                                                ' The editor stores IDW separators in the same Chr(n)
+                                                ' form as DWG ones, so they are decoded the same way.
+                                                SeparatorString = CStr(dRow.Item("Separator"))
+                                                If IsNumeric(SeparatorString) = True Then
+                                                    FieldInfo.AttrMapInfo(numAttrMaps).Separator = CStr(Chr(CByte(SeparatorString)))
+                                                ElseIf Left(LCase(SeparatorString), 4) = "chr(" Then
+                                                    FieldInfo.AttrMapInfo(numAttrMaps).Separator = CStr(Chr(CByte(Val(SeparatorString.Substring(4)))))
+                                                Else
+                                                    FieldInfo.AttrMapInfo(numAttrMaps).Separator = SeparatorString
+                                                End If
                                             End If
                                         End If
                                         FieldInfo.HasIDWMap = True

@@ -1146,6 +1146,7 @@ Module DBMS_Data
             End If
         Catch ex As Exception
             HandleError(True, ex, "", "GetDataViewIndexForThisFile")
+            Return -1
         End Try
     End Function
 
@@ -1283,6 +1284,9 @@ Module DBMS_Data
             Catch ex As Exception
                 MsgboxA("Bad search parameters: " & ex.Message)
                 HandleError(False, ex, "", "OpenNewDataView")
+                ' The view would still hold every record, so no tab is created for it.
+                thisDataView.Dispose()
+                Exit Sub
             End Try
             ' With no matching rows the view is disposed and no tab is created.
             If thisDataView.Count = 0 Then

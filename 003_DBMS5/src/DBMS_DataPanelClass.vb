@@ -350,6 +350,11 @@ Public Class DBMS_DataPanelClass
                 For i As Integer = 0 To Me.mTextBoxList.Length - 1
                     If Not Me.mEditDataObjList(i).FieldInfo.IsReadOnly Then
                         Me.mEditDataObjList(i).FieldText = Me.mTextBoxList(i).Text
+                        ' A shown date has DateFormat's two-digit year, which would be saved in
+                        ' another century, so the field takes the row's full date instead.
+                        If Me.mEditDataObjList(i).FieldInfo.GenericDataType = DBMS_DataClass.GEN_DATA_TYPE.DT_DATE AndAlso Me.mTextBoxList(i).Text <> "" Then
+                            Me.mEditDataObjList(i).FieldText = CStr(Me.CurrentRow(Me.mEditDataObjList(i).FieldInfo.Name))
+                        End If
                     End If
                 Next
             End If
@@ -411,9 +416,11 @@ Public Class DBMS_DataPanelClass
 
         If Not Me.mpnlDisplayContainer.Visible Then Return
 
-        ' Without permission the button strip is hidden, and nothing here shows it again.
+        ' The button strip is shown only with edit permission, also when it is granted later.
         If Not Me.mHasEditPermission Then
             Me.mpnlButtons.Visible = False
+        Else
+            Me.mpnlButtons.Visible = True
         End If
 
         Try
@@ -1464,6 +1471,11 @@ Public Class DBMS_DataPanelClass
         If Me.mTextBoxList.Length > 0 And Me.mEditDataObjList.Length = Me.mTextBoxList.Length Then
             For i As Integer = 0 To Me.mTextBoxList.Length - 1
                 Me.mEditDataObjList(i).FieldText = Me.mTextBoxList(i).Text
+                ' A shown date has DateFormat's two-digit year, which would be saved in another
+                ' century, so the field takes the row's full date instead.
+                If Me.mEditDataObjList(i).FieldInfo.GenericDataType = DBMS_DataClass.GEN_DATA_TYPE.DT_DATE AndAlso Me.mTextBoxList(i).Text <> "" Then
+                    Me.mEditDataObjList(i).FieldText = CStr(Me.CurrentRow(Me.mEditDataObjList(i).FieldInfo.Name))
+                End If
             Next
         End If
 

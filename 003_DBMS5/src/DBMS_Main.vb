@@ -1250,6 +1250,7 @@ Module DBMS_Main
             If AddedRecord Then
                 ThisTable.RejectChanges()
             End If
+            HandleError(True, ex, "", "AddTheseFilesToTable")
         Finally
             gDB.AutoView = OldAutoViewValue
             frmMain.Cursor = Cursors.Default

@@ -1097,22 +1097,23 @@ Exit_Proc:
 			retVal = FLAPI.WritePrivateProfileString(Section, KeyName, mReport.SortBy, ReportFile)
 
 			'Set Font
+			' Sizes and margins are written with a decimal point, the form OpenReport's Val reads.
 			KeyName = "Font"
 			retVal = FLAPI.WritePrivateProfileString(Section, KeyName, mReport.FontName, ReportFile)
 			KeyName = "FontSize"
-			retVal = FLAPI.WritePrivateProfileString(Section, KeyName, mReport.FontSize.ToString, ReportFile)
+			retVal = FLAPI.WritePrivateProfileString(Section, KeyName, mReport.FontSize.ToString(Globalization.CultureInfo.InvariantCulture), ReportFile)
 
 			'Set and save Margins
 			KeyName = "Printer"
 			retVal = FLAPI.WritePrivateProfileString(Section, KeyName, mReport.PrinterName, ReportFile)
 			KeyName = "Margin_Left"
-			retVal = FLAPI.WritePrivateProfileString(Section, KeyName, mReport.Margin_Left.ToString, ReportFile)
+			retVal = FLAPI.WritePrivateProfileString(Section, KeyName, mReport.Margin_Left.ToString(Globalization.CultureInfo.InvariantCulture), ReportFile)
 			KeyName = "Margin_Right"
-			retVal = FLAPI.WritePrivateProfileString(Section, KeyName, mReport.Margin_Right.ToString, ReportFile)
+			retVal = FLAPI.WritePrivateProfileString(Section, KeyName, mReport.Margin_Right.ToString(Globalization.CultureInfo.InvariantCulture), ReportFile)
 			KeyName = "Margin_Top"
-			retVal = FLAPI.WritePrivateProfileString(Section, KeyName, mReport.Margin_Top.ToString, ReportFile)
+			retVal = FLAPI.WritePrivateProfileString(Section, KeyName, mReport.Margin_Top.ToString(Globalization.CultureInfo.InvariantCulture), ReportFile)
 			KeyName = "Margin_Bottom"
-			retVal = FLAPI.WritePrivateProfileString(Section, KeyName, mReport.Margin_Bottom.ToString, ReportFile)
+			retVal = FLAPI.WritePrivateProfileString(Section, KeyName, mReport.Margin_Bottom.ToString(Globalization.CultureInfo.InvariantCulture), ReportFile)
 			KeyName = "Footer"
 			retVal = FLAPI.WritePrivateProfileString(Section, KeyName, mReport.Footer, ReportFile)
 			KeyName = "Header"
@@ -1145,7 +1146,8 @@ Exit_Proc:
 
 	Private Sub RunCurReport(ByVal Preview As Boolean)
 		Try
-			' Nothing is previewed or printed for an empty result.
+			' Nothing is previewed or printed for a rejected filter or an empty result.
+			If mReportDataView Is Nothing Then Exit Sub
 			If mReportDataView.Count = 0 Then
 				MsgboxA("There were no records mathching this search!")
 				Exit Sub
@@ -1190,6 +1192,8 @@ Exit_Proc:
 				Catch ex As Exception
 					MsgboxA("Bad search parameters: " & ex.Message)
 					HandleError(False, ex, , "GetReportData")
+					' The view would still hold the whole table, so nothing is reported.
+					mReportDataView = Nothing
 				End Try
 			End If
 

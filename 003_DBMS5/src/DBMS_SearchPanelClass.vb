@@ -273,7 +273,8 @@ Public Class DBMS_SearchPanelClass
 
     ''' <summary>
     ''' Saved field strings look like "name^value|name^value". The name runs to the first ^ and the
-    ''' rest of the pair is the value, so values may contain ^, as in "^^^F^ = 5". Example:
+    ''' rest of the pair is the value, so values may contain ^, as in "^^^F^ = 5". A | splits pairs
+    ''' only where a name and ^ follow it, so values may also contain |, as in "||Steel". Example:
     ''' "City^Boston|Age^20;30" sets City to Boston and Age to the range 20;30. Names match
     ''' case-insensitively, and pairs without ^ are skipped.
     ''' </summary>
@@ -292,7 +293,7 @@ Public Class DBMS_SearchPanelClass
         'If run from the SavedSearches, there is no data in the field array, so we will only want to set all fields
         If FieldValues = "" Then Exit Sub
 
-        Dim Fields() As String = FieldValues.Split("|")
+        Dim Fields() As String = System.Text.RegularExpressions.Regex.Split(FieldValues, "\|(?=[^|^]+\^)")
         If Fields.Length = 0 Then Exit Sub
         Dim FieldPair As String
         Dim DelPos As Integer
