@@ -349,12 +349,7 @@ Public Class DBMS_DataPanelClass
             If Me.mTextBoxList.Length > 0 And mEditDataObjList.Length = Me.mTextBoxList.Length Then
                 For i As Integer = 0 To Me.mTextBoxList.Length - 1
                     If Not Me.mEditDataObjList(i).FieldInfo.IsReadOnly Then
-                        Me.mEditDataObjList(i).FieldText = Me.mTextBoxList(i).Text
-                        ' A shown date has DateFormat's two-digit year, which would be saved in
-                        ' another century, so the field takes the row's full date instead.
-                        If Me.mEditDataObjList(i).FieldInfo.GenericDataType = DBMS_DataClass.GEN_DATA_TYPE.DT_DATE AndAlso Me.mTextBoxList(i).Text <> "" Then
-                            Me.mEditDataObjList(i).FieldText = CStr(Me.CurrentRow(Me.mEditDataObjList(i).FieldInfo.Name))
-                        End If
+                        Me.mEditDataObjList(i).FieldText = Me.EditTextFromRecord(i)
                     End If
                 Next
             End If
@@ -417,11 +412,7 @@ Public Class DBMS_DataPanelClass
         If Not Me.mpnlDisplayContainer.Visible Then Return
 
         ' The button strip is shown only with edit permission, also when it is granted later.
-        If Not Me.mHasEditPermission Then
-            Me.mpnlButtons.Visible = False
-        Else
-            Me.mpnlButtons.Visible = True
-        End If
+        Me.mpnlButtons.Visible = Me.mHasEditPermission
 
         Try
             Me.mpnlDisplay.Width = Me.mpnlDisplayContainer.Width
@@ -1470,16 +1461,22 @@ Public Class DBMS_DataPanelClass
         ' Copying by index is valid only when both lists were built from the same columns.
         If Me.mTextBoxList.Length > 0 And Me.mEditDataObjList.Length = Me.mTextBoxList.Length Then
             For i As Integer = 0 To Me.mTextBoxList.Length - 1
-                Me.mEditDataObjList(i).FieldText = Me.mTextBoxList(i).Text
-                ' A shown date has DateFormat's two-digit year, which would be saved in another
-                ' century, so the field takes the row's full date instead.
-                If Me.mEditDataObjList(i).FieldInfo.GenericDataType = DBMS_DataClass.GEN_DATA_TYPE.DT_DATE AndAlso Me.mTextBoxList(i).Text <> "" Then
-                    Me.mEditDataObjList(i).FieldText = CStr(Me.CurrentRow(Me.mEditDataObjList(i).FieldInfo.Name))
-                End If
+                Me.mEditDataObjList(i).FieldText = Me.EditTextFromRecord(i)
             Next
         End If
 
     End Sub
+    ''' <summary>
+    ''' The text edit field i starts with: the shown text, except for a date, whose shown text has
+    ''' DateFormat's two-digit year and would be saved in another century; it takes the row's full
+    ''' date.
+    ''' </summary>
+    Private Function EditTextFromRecord(ByVal i As Integer) As String
+        If Me.mEditDataObjList(i).FieldInfo.GenericDataType = DBMS_DataClass.GEN_DATA_TYPE.DT_DATE AndAlso Me.mTextBoxList(i).Text <> "" Then
+            Return CStr(Me.CurrentRow(Me.mEditDataObjList(i).FieldInfo.Name))
+        End If
+        Return Me.mTextBoxList(i).Text
+    End Function
     Private Sub ClearEditFields()
         Try
 

@@ -62,11 +62,10 @@ Public Class EasyHttp
             End If
             req = CType(WebRequest.Create(URL), HttpWebRequest)
             req.Method = "GET"
+            If ContentType <> "" Then
+                req.ContentType = ContentType
+            End If
 
-        End If
-
-        If ContentType <> "" Then
-            req.ContentType = ContentType
         End If
 
         Try
