@@ -537,6 +537,9 @@ Public Class DBMS_SearchPanelClass
                         End With
                     Else
                         mpnlScroll.Visible = False
+                        ' With no scroll bar to reach them, the fields go back to the top.
+                        mScrollBar.Value = 0
+                        mpnlDisplay.Top = 0
                     End If
 
                     Application.DoEvents()

@@ -259,6 +259,29 @@ Public Class DataJobsTests
         Assert.Equal({1, 2, 3, 4}, Grid.DataView.Cast(Of DataRowView).Select(Function(r) CInt(r("ID"))).OrderBy(Function(i) i))
     End Sub
 
+    ' Fields scrolled down in a short window come back to the top when the window grows past the
+    ' need of a scroll bar.
+    <Fact>
+    Public Sub SearchFieldsComeBackToTheTopWhenTheScrollBarGoes()
+        Dim Table As DataTable = OpenDemoTable()
+        Using Window As New Form With {.Height = 120}
+            Dim Parent As New DevComponents.DotNetBar.TabControlPanel With {.Dock = DockStyle.Fill}
+            Window.Controls.Add(Parent)
+            Window.Show()
+            Dim Panel As New DBMS_SearchPanelClass(Parent, New DevComponents.DotNetBar.TabControlPanel)
+            Panel.DataTable = Table
+            Dim Bar = CType(GetType(DBMS_SearchPanelClass).GetField("mScrollBar", Hidden).GetValue(Panel), VScrollBar)
+            Dim Display = CType(GetType(DBMS_SearchPanelClass).GetField("mpnlDisplay", Hidden).GetValue(Panel), Control)
+            Assert.True(Bar.Parent.Visible)
+            GetType(ScrollBar).GetMethod("OnScroll", Hidden).Invoke(Bar, {New ScrollEventArgs(ScrollEventType.ThumbTrack, 40)})
+            Assert.Equal(-40, Display.Top)
+
+            Window.Height = 800
+            Assert.False(Bar.Parent.Visible)
+            Assert.Equal(0, Display.Top)
+        End Using
+    End Sub
+
     ' ---- helpers ----
 
     ''' <summary>Types into the single-record panel's edit field for this column.</summary>
