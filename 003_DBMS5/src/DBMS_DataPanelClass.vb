@@ -468,6 +468,10 @@ Public Class DBMS_DataPanelClass
 
                     Else
                         Me.mpnlScroll.Visible = False
+                        ' With no scroll bar to reach them, the fields go back to the top.
+                        Me.mpnlDisplay.Top = 0
+                        ' While editing, the bar belongs to the edit panel, which ResizeEditPanel lays out next.
+                        If Not Me.mEditEnabled Then Me.mScrollBar.Value = 0
 
                     End If
                     Application.DoEvents()
@@ -1400,6 +1404,9 @@ Public Class DBMS_DataPanelClass
 
                     Else
                         Me.mpnlScroll.Visible = False
+                        ' With no scroll bar to reach them, the fields go back to the top.
+                        Me.mScrollBar.Value = 0
+                        Me.mpnlEditData.Top = 0
 
                     End If
                     Application.DoEvents()

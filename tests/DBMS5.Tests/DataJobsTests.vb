@@ -260,18 +260,29 @@ Public Class DataJobsTests
     End Sub
 
     ' Fields scrolled down in a short window come back to the top when the window grows past the
-    ' need of a scroll bar.
+    ' need of a scroll bar: on the search panel, and on the single-record panel shown and edited.
     <Fact>
-    Public Sub SearchFieldsComeBackToTheTopWhenTheScrollBarGoes()
+    Public Sub ScrolledFieldsComeBackToTheTopWhenTheScrollBarGoes()
         Dim Table As DataTable = OpenDemoTable()
+        ScrollDownAndGrow(Function(Parent) New DBMS_SearchPanelClass(Parent, New DevComponents.DotNetBar.TabControlPanel) With {.DataTable = Table}, "mpnlDisplay")
+        ScrollDownAndGrow(Function(Parent) New DBMS_DataPanelClass(Parent) With {.HasEditPermission = True, .DataView = Table.DefaultView}, "mpnlDisplay")
+        ScrollDownAndGrow(Function(Parent) New DBMS_DataPanelClass(Parent) With {.HasEditPermission = True, .DataView = Table.DefaultView, .EditEnabled = True}, "mpnlEditData")
+    End Sub
+
+    ' ---- helpers ----
+
+    ''' <summary>
+    ''' Makes a panel in a short window, scrolls it 40 pixels down, then makes the window tall:
+    ''' the scroll bar goes and the panel shown (Shown) is back at the top.
+    ''' </summary>
+    Private Sub ScrollDownAndGrow(ByVal Make As Func(Of DevComponents.DotNetBar.TabControlPanel, Object), ByVal Shown As String)
         Using Window As New Form With {.Height = 120}
             Dim Parent As New DevComponents.DotNetBar.TabControlPanel With {.Dock = DockStyle.Fill}
             Window.Controls.Add(Parent)
             Window.Show()
-            Dim Panel As New DBMS_SearchPanelClass(Parent, New DevComponents.DotNetBar.TabControlPanel)
-            Panel.DataTable = Table
-            Dim Bar = CType(GetType(DBMS_SearchPanelClass).GetField("mScrollBar", Hidden).GetValue(Panel), VScrollBar)
-            Dim Display = CType(GetType(DBMS_SearchPanelClass).GetField("mpnlDisplay", Hidden).GetValue(Panel), Control)
+            Dim Panel As Object = Make(Parent)
+            Dim Bar = CType(Panel.GetType().GetField("mScrollBar", Hidden).GetValue(Panel), VScrollBar)
+            Dim Display = CType(Panel.GetType().GetField(Shown, Hidden).GetValue(Panel), Control)
             Assert.True(Bar.Parent.Visible)
             GetType(ScrollBar).GetMethod("OnScroll", Hidden).Invoke(Bar, {New ScrollEventArgs(ScrollEventType.ThumbTrack, 40)})
             Assert.Equal(-40, Display.Top)
@@ -281,8 +292,6 @@ Public Class DataJobsTests
             Assert.Equal(0, Display.Top)
         End Using
     End Sub
-
-    ' ---- helpers ----
 
     ''' <summary>Types into the single-record panel's edit field for this column.</summary>
     Private Sub TypeInto(ByVal Field As String, ByVal Text As String)
